@@ -215,5 +215,18 @@ namespace WirelessDevStudioDemo
         [MethodImplAttribute(MethodImplOptions.InternalCall)]
         [DispIdAttribute(40)]
         public virtual extern void Dispose();
+
+        public virtual extern event _ISMSOCXEvents_EventQueuedEventHandler EventQueued;
+        public virtual extern event _ISMSOCXEvents_AsyncErrorEventHandler AsyncError;
+        public virtual extern event _ISMSOCXEvents_DataArrivalEventHandler DataArrival;
+        public virtual extern event _ISMSOCXEvents_HangedUpEventHandler HangedUp;
+        public virtual extern event _ISMSOCXEvents_CallWaitingEventHandler CallWaiting;
+        public virtual extern event _ISMSOCXEvents_CallEventHandler Call;
+        public virtual extern event _ISMSOCXEvents_ClipEventHandler Clip;
+        public virtual extern event _ISMSOCXEvents_SendErrorEventHandler SendError;
+        public virtual extern event _ISMSOCXEvents_SentEventHandler Sent;
+        public virtual extern event _ISMSOCXEvents_ReportEventHandler Report;
+        public virtual extern event _ISMSOCXEvents_ReceiveHexEventHandler ReceiveHex;
+        public virtual extern event _ISMSOCXEvents_ReceiveEventHandler Receive;
     }
 }

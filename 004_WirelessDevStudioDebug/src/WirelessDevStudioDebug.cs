@@ -119,6 +119,17 @@ namespace WirelessDevStudioDebug {
         [MethodImpl(MethodImplOptions.InternalCall)]
         [return: MarshalAs(UnmanagedType.BStr)]
         public virtual extern string Decode([In, Out, MarshalAs(UnmanagedType.BStr)] string Hex, [In] bool mt);
+
+        public virtual extern event _ISMSOCXEvents_AsyncErrorEventHandler AsyncError;
+        public virtual extern event _ISMSOCXEvents_DataArrivalEventHandler DataArrival;
+        public virtual extern event _ISMSOCXEvents_HangedUpEventHandler HangedUp;
+        public virtual extern event _ISMSOCXEvents_CallEventHandler Call;
+        public virtual extern event _ISMSOCXEvents_ClipEventHandler Clip;
+        public virtual extern event _ISMSOCXEvents_SendErrorEventHandler SendError;
+        public virtual extern event _ISMSOCXEvents_SentEventHandler Sent;
+        public virtual extern event _ISMSOCXEvents_ReportEventHandler Report;
+        public virtual extern event _ISMSOCXEvents_ReceiveHexEventHandler ReceiveHex;
+        public virtual extern event _ISMSOCXEvents_ReceiveEventHandler Receive;
     }
 
     /// <summary>
