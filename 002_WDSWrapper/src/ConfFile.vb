@@ -1,4 +1,9 @@
 Module ConfFile
+    ''' <summary>
+    ''' Set when the options dialog was closed other than by a valid OK.
+    ''' </summary>
+    Public CreateCfgFileCancelled As Boolean
+
     Public Function CreateCfgFile(ByVal Path As String) As Integer
         ' Reset before the dialog so that a cancel from an earlier call is not carried over.
         CreateCfgFileCancelled = False

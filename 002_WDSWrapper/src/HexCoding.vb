@@ -374,7 +374,6 @@ Friend Module HexCoding
 
         dest = ""
 
-        dest = dest & ToHex(CType(pdu.type, Long))
 
         has_extra_flag = False
 
