@@ -10,25 +10,33 @@ Friend Module Driver
     Private ReadOnly MessageBoxText As FieldInfo = GetType(Form).Assembly.GetType("System.Windows.Forms.MessageBox+MessageBoxForm").GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
 
     ''' <summary>
-    ''' Runs a step, answering each modal window it opens with the next answer (windows left
-    ''' over are cancelled). Returns what those windows said: a message box's text, else the
-    ''' window's name.
+    ''' Runs a step, answering the topmost modal window, each time another one shows, with the
+    ''' next answer (windows left over are cancelled). Returns what those windows said: a message box's text, else the
+    ''' window's type name.
     ''' </summary>
     Function Answering(ByVal stepToRun As Action, ByVal ParamArray answers() As Action(Of Form)) As List(Of String)
         Dim said As New List(Of String)
         Dim pending As New Queue(Of Action(Of Form))(answers)
         Dim last As Form = Nothing
+        Dim seen As Form = Nothing
         Dim poll As New Timer With {.Interval = 50}
         AddHandler poll.Tick,
             Sub()
-                For Each f As Form In Application.OpenForms.Cast(Of Form)().ToArray()
-                    If f.Modal AndAlso f.Visible AndAlso f.Enabled AndAlso f IsNot last Then
-                        last = f
-                        said.Add(If(MessageBoxText.DeclaringType.IsInstanceOfType(f), CStr(MessageBoxText.GetValue(f)), f.Name))
-                        If pending.Count > 0 Then pending.Dequeue()(f) Else f.DialogResult = DialogResult.Cancel
-                        Exit For
-                    End If
-                Next
+                Dim f As Form = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(o) o.Modal AndAlso o.Visible)
+                ' A window is answered once it has stayed on top for two ticks, when the one
+                ' answered before it has closed for good.
+                Dim stable As Boolean = f Is seen
+                seen = f
+                If stable AndAlso f IsNot Nothing AndAlso f IsNot last Then
+                    last = f
+                    ' Mono would finalize the undisposed dialog at exit, after its owner is gone.
+                    GC.SuppressFinalize(f)
+                    said.Add(If(MessageBoxText.DeclaringType.IsInstanceOfType(f), CStr(MessageBoxText.GetValue(f)), f.GetType().Name))
+                    ' Answered from the message queue, not inside this tick, so that a window the
+                    ' answer opens in turn is answered too.
+                    Dim answer As Action(Of Form) = If(pending.Count > 0, pending.Dequeue(), Press(DialogResult.Cancel))
+                    f.BeginInvoke(Sub() answer(f))
+                End If
             End Sub
         poll.Start()
         Try

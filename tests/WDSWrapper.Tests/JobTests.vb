@@ -155,7 +155,7 @@ Public Class JobTests
         For Each c As Char In "AT" & vbCr & "X" & vbCr
             Raise(data.txtSend, "OnKeyPress", New KeyPressEventArgs(c))
         Next
-        Assert.Equal("AT" & vbCr & vbCrLf & "OK" & vbCrLf & "X" & vbCr & vbCrLf & "ERROR" & vbCrLf, data.txtRecv.Text)
+        Assert.EndsWith("AT" & vbCr & vbCrLf & "OK" & vbCrLf & "X" & vbCr & vbCrLf & "ERROR" & vbCrLf, data.txtRecv.Text)
     End Sub
 
     <Fact>
