@@ -11,8 +11,8 @@ Friend Module Driver
 
     ''' <summary>
     ''' Runs a step, answering the topmost modal window, each time another one shows, with the
-    ''' next answer (windows left over are cancelled). Returns what those windows said: a message box's text, else the
-    ''' window's type name.
+    ''' next answer (windows left over are cancelled). Returns what those windows said: a
+    ''' message box's text, else the window's type name.
     ''' </summary>
     Function Answering(ByVal stepToRun As Action, ByVal ParamArray answers() As Action(Of Form)) As List(Of String)
         Dim said As New List(Of String)
