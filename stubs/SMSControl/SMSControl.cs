@@ -97,19 +97,13 @@ namespace SMSControlStandIn
         public int Send(string Msg, string Address, string Sender, string SendDate, bool flash, bool request_report, out int Count, out int Timestamp, bool allow_long_message)
         {
             Require();
-            Message m = new Message { Text = Msg, Sender = Sender, Recipients = Address.Split('/'), Flash = flash, Report = request_report };
-            Count = m.Recipients.Length;
-            Timestamp = Now();
-            return Deliver(new[] { m });
+            return Deliver(new[] { TextMessage(Msg, Address, Sender, flash, request_report) }, out Count, out Timestamp);
         }
 
         public int SendHex(string HexMessage, out int Count, out int Timestamp)
         {
             Require();
-            Message m = ParseSubmit(HexMessage);
-            Count = m.Recipients.Length;
-            Timestamp = Now();
-            return Deliver(new[] { m });
+            return Deliver(new[] { ParseSubmit(HexMessage) }, out Count, out Timestamp);
         }
 
         public string Memories()
@@ -157,7 +151,7 @@ namespace SMSControlStandIn
         public int AddMessage(string Msg, string Address, string Sender, string SendDate, bool flash, bool request_report, bool allow_long_message)
         {
             Require();
-            return Enqueue(new Message { Text = Msg, Sender = Sender, Recipients = Address.Split('/'), Flash = flash, Report = request_report });
+            return Enqueue(TextMessage(Msg, Address, Sender, flash, request_report));
         }
 
         public int AddMessageHex(string HexMessage)
@@ -176,11 +170,7 @@ namespace SMSControlStandIn
         public int FlushQueue(out int Count, out int Timestamp)
         {
             Require();
-            Count = 0;
-            foreach (Message m in queue)
-                Count += m.Recipients.Length;
-            Timestamp = Now();
-            int batch = Deliver(queue);
+            int batch = Deliver(queue, out Count, out Timestamp);
             queue.Clear();
             return batch;
         }
@@ -275,6 +265,11 @@ namespace SMSControlStandIn
                 File.AppendAllText(logFile, DateTime.Now.ToString("yyyy-MM-dd HH:mm:ss ") + line + Environment.NewLine);
         }
 
+        private static Message TextMessage(string text, string address, string sender, bool flash, bool report)
+        {
+            return new Message { Text = text, Sender = sender, Recipients = address.Split('/'), Flash = flash, Report = report };
+        }
+
         private int Enqueue(Message m)
         {
             queue.Add(m);
@@ -284,14 +279,18 @@ namespace SMSControlStandIn
 
         /// <summary>
         /// Sends the messages as one batch: each recipient that is a phone number gets a Sent
-        /// event (and a Report when one was asked), any other a SendError.
+        /// event (and a Report when one was asked), any other a SendError. Count is the number
+        /// of recipients.
         /// </summary>
-        private int Deliver(IEnumerable<Message> messages)
+        private int Deliver(IEnumerable<Message> messages, out int count, out int timestamp)
         {
             int batch = ++lastBatch;
+            count = 0;
+            timestamp = Now();
             foreach (Message m in messages)
                 foreach (string recipient in m.Recipients)
                 {
+                    count++;
                     int id = ++lastMsg, now = Now();
                     if (!Regex.IsMatch(recipient, @"^\+?[0-9]+$"))
                     {
