@@ -56,6 +56,7 @@ Partial Friend Class frmSMSOCX
     Private Sub cmdConnect_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdConnect.Click
         On Error GoTo ErrHandler
         Cursor.Current = System.Windows.Forms.Cursors.WaitCursor
+        ClearDataWin()
         SMSOCX.Connect(CfgFile, LogFile, 1)
 ExitHere:
         Cursor.Current = System.Windows.Forms.Cursors.Default

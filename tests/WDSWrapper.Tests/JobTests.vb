@@ -156,6 +156,8 @@ Public Class JobTests
             Raise(data.txtSend, "OnKeyPress", New KeyPressEventArgs(c))
         Next
         Assert.EndsWith("AT" & vbCr & vbCrLf & "OK" & vbCrLf & "X" & vbCr & vbCrLf & "ERROR" & vbCrLf, data.txtRecv.Text)
+        main.cmdConnect.PerformClick()
+        Assert.Equal("", data.txtRecv.Text)
     End Sub
 
     <Fact>

@@ -125,7 +125,6 @@ Public Class RuleTests
     <Fact>
     Public Sub DataWindowKeepsTheEndOfALongBuffer()
         Connected().cmdDataWin.PerformClick()
-        ClearDataWin()
         Dim received As String = String.Concat(Enumerable.Repeat("+CMTI: ""SM"",1" & vbCrLf, 2068))
         AddToDataWin(received, True)
         AddToDataWin("OK" & vbCrLf, True)
