@@ -20,6 +20,7 @@ Module ConfFile
         If Len(ComPort) > 0 Then
             Dim RetVal As Integer
             RetVal = CreateModemCfg(Path, ComPort, SimPin, Memory, DeleteMsgAtStartup)
+            CreateCfgFile = RetVal
         End If
     End Function
 

@@ -382,6 +382,8 @@ Friend Module HexCoding
                 dest = dest & ToHex(CType(pdu.deliver.flags, Long))
                 If Len(pdu.deliver.channel) > 0 Then
                     has_extra_flag = True
+                    ' The flags byte, all that is written so far, is marked as well.
+                    dest = ToHex(CType(pdu.deliver.flags Or SMS_TPDU_HAS_EXTRA_FLAGS, Long))
                     dest = dest & ToHex(SMS_BITS_TP_EXTRA_HAS_CHANNEL)
                     tmp_len = Len(pdu.deliver.channel)
                     ' The channel length must fit in one byte. Longer channels return -1
@@ -391,7 +393,7 @@ Friend Module HexCoding
                         Exit Function
                     End If
                     dest = dest & ToHex(tmp_len)
-                    dest = dest & pdu.deliver.channel
+                    dest = dest & ToHexStr(pdu.deliver.channel)
                 End If
                 tmp_short = sms_addr_serialize(tmp, pdu.deliver.orig_addr)
                 If tmp_short <> 0 Then
@@ -435,6 +437,7 @@ Friend Module HexCoding
                 dest = dest & ToHex(CType(pdu.submit.flags, Long))
                 If (pdu.submit.QoS > 0) Then
                     has_extra_flag = True
+                    dest = ToHex(CType(pdu.submit.flags Or SMS_TPDU_HAS_EXTRA_FLAGS, Long))
                     dest = dest & ToHex(SMS_BITS_TP_EXTRA_HAS_QOS)
                     dest = dest & ToHex(CType(pdu.submit.QoS, Long))
                 End If
@@ -515,7 +518,7 @@ Friend Module HexCoding
                 dest = dest & tmp
             Case PDU_STATUS_REPORT
                 dest = dest & ToHex(CType(pdu.status_report.has_pi, Long))
-                dest = dest & ToHex(CType(pdu.status_report.flags, Long))
+                dest = dest & ToHex(CType(pdu.status_report.flags Or SMS_TPDU_HAS_EXTRA_FLAGS, Long))
                 ' Status reports always get an extra-flags byte with HAS_REASON set, so they
                 ' are always written with the explicit status byte and the two-byte reason
                 ' further down.
@@ -529,7 +532,7 @@ Friend Module HexCoding
                         Exit Function
                     End If
                     dest = dest & ToHex(tmp_len)
-                    dest = dest & pdu.status_report.channel
+                    dest = dest & ToHexStr(pdu.status_report.channel)
                 Else
                     dest = dest & ToHex(SMS_BITS_TP_EXTRA_HAS_REASON)
                 End If
@@ -661,7 +664,8 @@ err_exception:
         ' same pattern.
         src = Mid(src, 3)
 
-        dest.type = tmp_short
+        ' &H80 on the type byte repeats the flags byte's mark and is dropped here.
+        dest.type = tmp_short And Not SMS_TPDU_HAS_EXTRA_FLAGS
 
         Select Case dest.type
             Case PDU_DELIVER
@@ -1565,8 +1569,8 @@ err_exception:
 
     ''' <summary>
     ''' Layout is the type as two bytes (high byte first), a single_shot byte, then data that
-    ''' depends on the type. RELATIVE adds selector 0 and four bytes of seconds. RELATIVE Or
-    ''' HHMMSS (&amp;H110) adds selector 1 and a timestamp. NONE and ABSOLUTE add nothing.
+    ''' depends on the type. NONE and RELATIVE add selector 0 and four bytes of seconds.
+    ''' ABSOLUTE and RELATIVE Or HHMMSS (&amp;H110) add selector 1 and a timestamp.
     ''' Returns 0 by reaching the end, or -1 for any other type.
     ''' </summary>
     Private Function sms_vp_serialize(ByRef dest As String, _
@@ -1580,18 +1584,14 @@ err_exception:
         dest = dest & ToHex(CType(Data.single_shot, Long))
 
         Select Case Data.type
-            Case SMS_VP_NONE
-                ' do nothing
-            Case SMS_VP_RELATIVE
+            Case SMS_VP_NONE, SMS_VP_RELATIVE
                 dest = dest & ToHex(CType(0, Long))
                 ' seconds is written as four bytes, highest first, so 3600 gives "00000E10".
                 dest = dest & ToHex(CType(Fix(Data.seconds \ &H1000000), Long))
                 dest = dest & ToHex(CType(Fix(Data.seconds \ &H10000), Long))
                 dest = dest & ToHex(CType(Fix(Data.seconds \ &H100), Long))
                 dest = dest & ToHex(CType(Data.seconds, Long))
-            Case SMS_VP_ABSOLUTE
-                'do nothing
-            Case SMS_VP_RELATIVE Or SMS_VP_HHMMSS
+            Case SMS_VP_ABSOLUTE, SMS_VP_RELATIVE Or SMS_VP_HHMMSS
                 Dim tmp As String
                 Dim tmp_short As Short
                 dest = dest & ToHex(1)

@@ -153,7 +153,7 @@ ErrHandler:
 			' Strips double quotes, so the text "A","B" gives the items A and B.
 			Call Me.cmbMemories.Items.Add(Replace(arr(idx), Chr(34), ""))
 		Next idx
-		If upper > 0 Then
+		If upper >= 0 Then
 			Me.cmbMemories.SelectedIndex = 0
 		End If
 ExitHere: 

@@ -282,6 +282,8 @@ abort:
         batchid = frmSMSOCX.DefInstance.SMSOCX.FlushQueue(l_Value1, l_Value2)
 		
 		txtResult.Text = "Message(s) sent successfully. Batch ID: '" & CStr(batchid) & "'"
+		prDataInQueue = 0
+		lblQueued.Text = "0"
 
 finish:
 		System.Windows.Forms.Cursor.Current = Cursors.Default

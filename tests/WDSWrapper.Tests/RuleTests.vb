@@ -50,7 +50,47 @@ Public Class RuleTests
         Assert.Equal("39111", back.deliver.orig_addr.value)
         Assert.Equal(15S, back.deliver.sc_timestamp.lDay)
         Assert.Equal("Hi there", back.deliver.Data.Data)
+
+        ' A channel, a QoS and a status report each add an extra-flags byte; every validity
+        ' type is read back.
+        deliver.deliver.channel = "Ch7"
+        back = ReadBack(deliver)
+        Assert.Equal("Ch7", back.deliver.channel)
+        Assert.Equal("Hi there", back.deliver.Data.Data)
+        pdu.submit.QoS = 2
+        pdu.submit.validity.type = HexCoding.SMS_VP_NONE
+        back = ReadBack(pdu)
+        Assert.Equal(2S, back.submit.QoS)
+        Assert.Equal("Ωμέγα", back.submit.Data.Data)
+        pdu.submit.validity.type = HexCoding.SMS_VP_ABSOLUTE
+        pdu.submit.validity.timestamp.lDay = 20
+        Assert.Equal(20S, ReadBack(pdu).submit.validity.timestamp.lDay)
+        Dim report As HexCoding.sms_tpdu
+        report.type = HexCoding.PDU_STATUS_REPORT
+        report.status_report.Recipient.value = "39111"
+        report.status_report.status = HexCoding.SMS_TPDU_STATUS_DELIVERED
+        report.status_report.reason = 5
+        report.status_report.Data.header = ""
+        report.status_report.Data.Data = "ok"
+        back = ReadBack(report)
+        Assert.Equal("39111", back.status_report.Recipient.value)
+        Assert.Equal(HexCoding.SMS_TPDU_STATUS_DELIVERED, back.status_report.status)
+        Assert.Equal(5, back.status_report.reason)
+        Assert.Equal("ok", back.status_report.Data.Data)
     End Sub
+
+    ''' <summary>
+    ''' Writes pdu and reads it back, with no error and no message box.
+    ''' </summary>
+    Private Function ReadBack(ByVal pdu As HexCoding.sms_tpdu) As HexCoding.sms_tpdu
+        Dim hex As String = ""
+        Dim back As HexCoding.sms_tpdu
+        Assert.Empty(Answering(Sub()
+                                   Assert.Equal(0S, HexCoding.sms_serialize(hex, pdu))
+                                   Assert.Equal(0S, HexCoding.sms_deserialize(back, hex))
+                               End Sub))
+        Return back
+    End Function
 
     <Fact>
     Public Sub Win2GSMGivesOneCodePerCharacterAndEscapesExtensions()
@@ -96,6 +136,15 @@ Public Class RuleTests
         Dim cfg As String = File.ReadAllText(frmSMSOCX.CfgFile)
         Assert.Contains("device = ""COM2""", cfg)
         Assert.DoesNotContain("pin =", cfg)
+        ' A pasted PIN passes the key filter; CreateModemCfg refuses it and the caller hears so.
+        said = Answering(Sub() result = CreateCfgFile(frmSMSOCX.CfgFile),
+            Sub(f)
+                DirectCast(f, frmGSMOptions).txtPIN.Text = "12a"
+                ok(f)
+            End Sub,
+            Press(DialogResult.OK))
+        Assert.Equal({"frmGSMOptions", "Bad PIN"}, said)
+        Assert.Equal(-1, result)
     End Sub
 
     <Fact>
