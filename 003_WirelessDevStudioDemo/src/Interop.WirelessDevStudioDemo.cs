@@ -92,8 +92,8 @@ namespace WirelessDevStudioDemo
 			{
 				int index = 0;
 				// The count is taken before removal. It covers sinks of every event kind, not only
-				// this one.
-				int cnt = m_aEventSinkHelpers.Count;
+				// this one. With no list, before the first add or after the last remove, it is 0.
+				int cnt = m_aEventSinkHelpers == null ? 0 : m_aEventSinkHelpers.Count;
 				if (index >= cnt)
 				{
 					return;
@@ -165,7 +165,7 @@ namespace WirelessDevStudioDemo
 			try
 			{
 				int index = 0;
-				int cnt = m_aEventSinkHelpers.Count;
+				int cnt = m_aEventSinkHelpers == null ? 0 : m_aEventSinkHelpers.Count;
 				if (index >= cnt)
 				{
 					return;
@@ -225,7 +225,7 @@ namespace WirelessDevStudioDemo
 			try
 			{
 				int index = 0;
-				int cnt = m_aEventSinkHelpers.Count;
+				int cnt = m_aEventSinkHelpers == null ? 0 : m_aEventSinkHelpers.Count;
 				if (index >= cnt)
 				{
 					return;
@@ -285,7 +285,7 @@ namespace WirelessDevStudioDemo
 			try
 			{
 				int index = 0;
-				int cnt = m_aEventSinkHelpers.Count;
+				int cnt = m_aEventSinkHelpers == null ? 0 : m_aEventSinkHelpers.Count;
 				if (index >= cnt)
 				{
 					return;
@@ -343,7 +343,7 @@ namespace WirelessDevStudioDemo
 			try
 			{
 				int index = 0;
-				int cnt = m_aEventSinkHelpers.Count;
+				int cnt = m_aEventSinkHelpers == null ? 0 : m_aEventSinkHelpers.Count;
 				if (index >= cnt)
 				{
 					return;
@@ -401,7 +401,7 @@ namespace WirelessDevStudioDemo
 			try
 			{
 				int index = 0;
-				int cnt = m_aEventSinkHelpers.Count;
+				int cnt = m_aEventSinkHelpers == null ? 0 : m_aEventSinkHelpers.Count;
 				if (index >= cnt)
 				{
 					return;
@@ -459,7 +459,7 @@ namespace WirelessDevStudioDemo
 			try
 			{
 				int index = 0;
-				int cnt = m_aEventSinkHelpers.Count;
+				int cnt = m_aEventSinkHelpers == null ? 0 : m_aEventSinkHelpers.Count;
 				if (index >= cnt)
 				{
 					return;
@@ -517,7 +517,7 @@ namespace WirelessDevStudioDemo
 			try
 			{
 				int index = 0;
-				int cnt = m_aEventSinkHelpers.Count;
+				int cnt = m_aEventSinkHelpers == null ? 0 : m_aEventSinkHelpers.Count;
 				if (index >= cnt)
 				{
 					return;
@@ -575,7 +575,7 @@ namespace WirelessDevStudioDemo
 			try
 			{
 				int index = 0;
-				int cnt = m_aEventSinkHelpers.Count;
+				int cnt = m_aEventSinkHelpers == null ? 0 : m_aEventSinkHelpers.Count;
 				if (index >= cnt)
 				{
 					return;
@@ -633,7 +633,7 @@ namespace WirelessDevStudioDemo
 			try
 			{
 				int index = 0;
-				int cnt = m_aEventSinkHelpers.Count;
+				int cnt = m_aEventSinkHelpers == null ? 0 : m_aEventSinkHelpers.Count;
 				if (index >= cnt)
 				{
 					return;
@@ -692,7 +692,7 @@ namespace WirelessDevStudioDemo
 			try
 			{
 				int index = 0;
-				int cnt = m_aEventSinkHelpers.Count;
+				int cnt = m_aEventSinkHelpers == null ? 0 : m_aEventSinkHelpers.Count;
 				if (index >= cnt)
 				{
 					return;
@@ -750,7 +750,7 @@ namespace WirelessDevStudioDemo
 			try
 			{
 				int index = 0;
-				int cnt = m_aEventSinkHelpers.Count;
+				int cnt = m_aEventSinkHelpers == null ? 0 : m_aEventSinkHelpers.Count;
 				if (index >= cnt)
 				{
 					return;
