@@ -82,8 +82,8 @@ namespace WirelessDevStudioDebug
 			lock (this)
 			{
 				// Taken before RemoveAt: a value of 1 means the list held only the helper being
-				// removed, so it is now empty.
-				int count = m_aEventSinkHelpers.Count;
+				// removed, so it is now empty. With no list, nothing is held and it is 0.
+				int count = m_aEventSinkHelpers == null ? 0 : m_aEventSinkHelpers.Count;
 				for (int index = 0; index < count; index++)
 				{
 					_ISMSOCXEvents_SinkHelper tmp = (_ISMSOCXEvents_SinkHelper) m_aEventSinkHelpers[index];
@@ -136,7 +136,7 @@ namespace WirelessDevStudioDebug
 		{
 			lock (this)
 			{
-				int count = m_aEventSinkHelpers.Count;
+				int count = m_aEventSinkHelpers == null ? 0 : m_aEventSinkHelpers.Count;
 				for (int index = 0; index < count; index++)
 				{
 					_ISMSOCXEvents_SinkHelper tmp = (_ISMSOCXEvents_SinkHelper) m_aEventSinkHelpers[index];
@@ -183,7 +183,7 @@ namespace WirelessDevStudioDebug
 		{
 			lock (this)
 			{
-				int count = m_aEventSinkHelpers.Count;
+				int count = m_aEventSinkHelpers == null ? 0 : m_aEventSinkHelpers.Count;
 				for (int index = 0; index < count; index++)
 				{
 					_ISMSOCXEvents_SinkHelper tmp = (_ISMSOCXEvents_SinkHelper) m_aEventSinkHelpers[index];
@@ -230,7 +230,7 @@ namespace WirelessDevStudioDebug
 		{
 			lock (this)
 			{
-				int count = m_aEventSinkHelpers.Count;
+				int count = m_aEventSinkHelpers == null ? 0 : m_aEventSinkHelpers.Count;
 				for (int index = 0; index < count; index++)
 				{
 					_ISMSOCXEvents_SinkHelper tmp = (_ISMSOCXEvents_SinkHelper) m_aEventSinkHelpers[index];
@@ -277,7 +277,7 @@ namespace WirelessDevStudioDebug
 		{
 			lock (this)
 			{
-				int count = m_aEventSinkHelpers.Count;
+				int count = m_aEventSinkHelpers == null ? 0 : m_aEventSinkHelpers.Count;
 				for (int index = 0; index < count; index++)
 				{
 					_ISMSOCXEvents_SinkHelper tmp = (_ISMSOCXEvents_SinkHelper) m_aEventSinkHelpers[index];
@@ -324,7 +324,7 @@ namespace WirelessDevStudioDebug
 		{
 			lock (this)
 			{
-				int count = m_aEventSinkHelpers.Count;
+				int count = m_aEventSinkHelpers == null ? 0 : m_aEventSinkHelpers.Count;
 				for (int index = 0; index < count; index++)
 				{
 					_ISMSOCXEvents_SinkHelper tmp = (_ISMSOCXEvents_SinkHelper) m_aEventSinkHelpers[index];
@@ -371,7 +371,7 @@ namespace WirelessDevStudioDebug
 		{
 			lock (this)
 			{
-				int count = m_aEventSinkHelpers.Count;
+				int count = m_aEventSinkHelpers == null ? 0 : m_aEventSinkHelpers.Count;
 				for (int index = 0; index < count; index++)
 				{
 					_ISMSOCXEvents_SinkHelper tmp = (_ISMSOCXEvents_SinkHelper) m_aEventSinkHelpers[index];
@@ -418,7 +418,7 @@ namespace WirelessDevStudioDebug
 		{
 			lock (this)
 			{
-				int count = m_aEventSinkHelpers.Count;
+				int count = m_aEventSinkHelpers == null ? 0 : m_aEventSinkHelpers.Count;
 				for (int index = 0; index < count; index++)
 				{
 					_ISMSOCXEvents_SinkHelper tmp = (_ISMSOCXEvents_SinkHelper) m_aEventSinkHelpers[index];
@@ -465,7 +465,7 @@ namespace WirelessDevStudioDebug
 		{
 			lock (this)
 			{
-				int count = m_aEventSinkHelpers.Count;
+				int count = m_aEventSinkHelpers == null ? 0 : m_aEventSinkHelpers.Count;
 				for (int index = 0; index < count; index++)
 				{
 					_ISMSOCXEvents_SinkHelper tmp = (_ISMSOCXEvents_SinkHelper) m_aEventSinkHelpers[index];
@@ -512,7 +512,7 @@ namespace WirelessDevStudioDebug
 		{
 			lock (this)
 			{
-				int count = m_aEventSinkHelpers.Count;
+				int count = m_aEventSinkHelpers == null ? 0 : m_aEventSinkHelpers.Count;
 				for (int index = 0; index < count; index++)
 				{
 					_ISMSOCXEvents_SinkHelper tmp = (_ISMSOCXEvents_SinkHelper) m_aEventSinkHelpers[index];
