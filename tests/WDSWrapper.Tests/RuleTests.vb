@@ -31,9 +31,7 @@ Public Class RuleTests
         Assert.Equal(pdu.submit.Data.Data, back.submit.Data.Data)
         pdu.submit.Data.dcs.alphabet = HexCoding.SMS_ADCS_UCS2
         pdu.submit.Data.Data = "Ωμέγα"
-        Assert.Equal(0S, HexCoding.sms_serialize(hex, pdu))
-        Assert.Equal(0S, HexCoding.sms_deserialize(back, hex))
-        Assert.Equal("Ωμέγα", back.submit.Data.Data)
+        Assert.Equal("Ωμέγα", ReadBack(pdu).submit.Data.Data)
 
         Dim deliver As HexCoding.sms_tpdu
         deliver.type = HexCoding.PDU_DELIVER
@@ -44,8 +42,7 @@ Public Class RuleTests
         deliver.deliver.Data.header = ""
         deliver.deliver.Data.dcs.alphabet = HexCoding.SMS_ADCS_8BIT
         deliver.deliver.Data.Data = "Hi there"
-        Assert.Equal(0S, HexCoding.sms_serialize(hex, deliver))
-        Assert.Equal(0S, HexCoding.sms_deserialize(back, hex))
+        back = ReadBack(deliver)
         Assert.Equal(HexCoding.PDU_DELIVER, back.type)
         Assert.Equal("39111", back.deliver.orig_addr.value)
         Assert.Equal(15S, back.deliver.sc_timestamp.lDay)
