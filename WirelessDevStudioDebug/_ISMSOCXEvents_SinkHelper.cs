@@ -35,41 +35,41 @@ namespace WirelessDevStudioDebug {
         /// Every event method follows the same rule: with no handler attached the event is dropped
         /// silently, with no error returned to the caller.
         /// </summary>
-        public void AsyncError(int a, int b, int c, string d) {
+        public void AsyncError(int Timestamp, int CommandID, int ErrorCode, string Description) {
             // The field is read twice, so a handler cleared on another thread between check and
             // call could be invoked as null.
-            if ((this.m_AsyncErrorDelegate != null)) {
-                this.m_AsyncErrorDelegate(a, b, c, d);
+            if (this.m_AsyncErrorDelegate != null) {
+                this.m_AsyncErrorDelegate(Timestamp, CommandID, ErrorCode, Description);
             }
         }
         
         public void DataArrival() {
-            if ((this.m_DataArrivalDelegate != null)) {
+            if (this.m_DataArrivalDelegate != null) {
                 this.m_DataArrivalDelegate();
             }
         }
         
         public void HangedUp() {
-            if ((this.m_HangedUpDelegate != null)) {
+            if (this.m_HangedUpDelegate != null) {
                 this.m_HangedUpDelegate();
             }
         }
         
-        public void Call(string a) {
-            if ((this.m_CallDelegate != null)) {
-                this.m_CallDelegate(a);
+        public void Call(string CallType) {
+            if (this.m_CallDelegate != null) {
+                this.m_CallDelegate(CallType);
             }
         }
         
-        public void Clip(string a) {
-            if ((this.m_ClipDelegate != null)) {
-                this.m_ClipDelegate(a);
+        public void Clip(string Address) {
+            if (this.m_ClipDelegate != null) {
+                this.m_ClipDelegate(Address);
             }
         }
         
-        public void SendError(int a, int b, int c, int d, string e) {
-            if ((this.m_SendErrorDelegate != null)) {
-                this.m_SendErrorDelegate(a, b, c, d, e);
+        public void SendError(int Error, int Timestamp, int BatchID, int MsgID, string Description) {
+            if (this.m_SendErrorDelegate != null) {
+                this.m_SendErrorDelegate(Error, Timestamp, BatchID, MsgID, Description);
             }
         }
         
@@ -77,27 +77,27 @@ namespace WirelessDevStudioDebug {
         /// Arguments are passed through unchanged and in order; their meaning is fixed by the
         /// delegate type, not by this class.
         /// </summary>
-        public void Sent(int a, int b, int c, bool d, int e, bool f, int g) {
-            if ((this.m_SentDelegate != null)) {
-                this.m_SentDelegate(a, b, c, d, e, f, g);
+        public void Sent(int Timestamp, int BatchID, int MsgID, bool ReliableST, int SMSCTmstamp, bool ReliableMRef, int MRef) {
+            if (this.m_SentDelegate != null) {
+                this.m_SentDelegate(Timestamp, BatchID, MsgID, ReliableST, SMSCTmstamp, ReliableMRef, MRef);
             }
         }
         
-        public void Report(int a, int b, string c, string d, string e) {
-            if ((this.m_ReportDelegate != null)) {
-                this.m_ReportDelegate(a, b, c, d, e);
+        public void Report(int Status, int MRef, string Recipient, string Discharge, string Data) {
+            if (this.m_ReportDelegate != null) {
+                this.m_ReportDelegate(Status, MRef, Recipient, Discharge, Data);
             }
         }
         
-        public void ReceiveHex(string a, string b) {
-            if ((this.m_ReceiveHexDelegate != null)) {
-                this.m_ReceiveHexDelegate(a, b);
+        public void ReceiveHex(string HexMessage, string SCA) {
+            if (this.m_ReceiveHexDelegate != null) {
+                this.m_ReceiveHexDelegate(HexMessage, SCA);
             }
         }
         
-        public void Receive(string a, string b, string c, string d, int e, int f, int g) {
-            if ((this.m_ReceiveDelegate != null)) {
-                this.m_ReceiveDelegate(a, b, c, d, e, f, g);
+        public void Receive(string Sender, string Text, string Timestamp, string SCA, int cat_cnt, int cat_total, int cat_ref) {
+            if (this.m_ReceiveDelegate != null) {
+                this.m_ReceiveDelegate(Sender, Text, Timestamp, SCA, cat_cnt, cat_total, cat_ref);
             }
         }
         

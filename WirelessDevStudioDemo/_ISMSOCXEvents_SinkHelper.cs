@@ -30,16 +30,14 @@ namespace WirelessDevStudioDemo
       if (m_EventQueuedDelegate != null)
       {
         m_EventQueuedDelegate();
-        return;
       }
     }
 
-    public void AsyncError(int a, int b, int c, string d)
+    public void AsyncError(int Timestamp, int CommandID, int ErrorCode, string Description)
     {
       if (m_AsyncErrorDelegate != null)
       {
-        m_AsyncErrorDelegate(a, b, c, d);
-        return;
+        m_AsyncErrorDelegate(Timestamp, CommandID, ErrorCode, Description);
       }
     }
 
@@ -48,7 +46,6 @@ namespace WirelessDevStudioDemo
       if (m_DataArrivalDelegate != null)
       {
         m_DataArrivalDelegate();
-        return;
       }
     }
 
@@ -57,43 +54,38 @@ namespace WirelessDevStudioDemo
       if (m_HangedUpDelegate != null)
       {
         m_HangedUpDelegate();
-        return;
       }
     }
 
-    public void CallWaiting(string a)
+    public void CallWaiting(string Address)
     {
       if (m_CallWaitingDelegate != null)
       {
-        m_CallWaitingDelegate(a);
-        return;
+        m_CallWaitingDelegate(Address);
       }
     }
 
-    public void Call(string a)
+    public void Call(string CallType)
     {
       if (m_CallDelegate != null)
       {
-        m_CallDelegate(a);
-        return;
+        m_CallDelegate(CallType);
       }
     }
 
-    public void Clip(string a)
+    public void Clip(string Address)
     {
       if (m_ClipDelegate != null)
       {
-        m_ClipDelegate(a);
-        return;
+        m_ClipDelegate(Address);
       }
     }
 
-    public void SendError(int a, int b, int c, int d, string e, string f)
+    public void SendError(int Error, int Timestamp, int BatchID, int MsgID, string Recipient, string Description)
     {
       if (m_SendErrorDelegate != null)
       {
-        m_SendErrorDelegate(a, b, c, d, e, f);
-        return;
+        m_SendErrorDelegate(Error, Timestamp, BatchID, MsgID, Recipient, Description);
       }
     }
 
@@ -101,40 +93,36 @@ namespace WirelessDevStudioDemo
     /// VariantBool marshals these flags as COM VARIANT_BOOL, where true is -1 and 0 is false.
     /// Default bool marshaling would expect a 4-byte Win32 BOOL and mismatch the caller.
     /// </summary>
-    public void Sent(int a, int b, int c, string d, 
-      [MarshalAs(UnmanagedType.VariantBool)] bool e, int f, [MarshalAs(UnmanagedType.VariantBool)] bool g, int h)
+    public void Sent(int Timestamp, int BatchID, int MsgID, string Recipient, 
+      [MarshalAs(UnmanagedType.VariantBool)] bool ReliableST, int SMSCTmstamp, [MarshalAs(UnmanagedType.VariantBool)] bool ReliableMRef, int MRef)
     {
       if (m_SentDelegate != null)
       {
-        m_SentDelegate(a, b, c, d, e, f, g, h);
-        return;
+        m_SentDelegate(Timestamp, BatchID, MsgID, Recipient, ReliableST, SMSCTmstamp, ReliableMRef, MRef);
       }
     }
 
-    public void Report(int a, int b, int c, string d, int e, int f, string g)
+    public void Report(int Status, int Reason, int MRef, string Recipient, int SMSCTmstamp, int Discharge, string Data)
     {
       if (m_ReportDelegate != null)
       {
-        m_ReportDelegate(a, b, c, d, e, f, g);
-        return;
+        m_ReportDelegate(Status, Reason, MRef, Recipient, SMSCTmstamp, Discharge, Data);
       }
     }
 
-    public void ReceiveHex(string a, string b)
+    public void ReceiveHex(string HexMessage, string SCA)
     {
       if (m_ReceiveHexDelegate != null)
       {
-        m_ReceiveHexDelegate(a, b);
-        return;
+        m_ReceiveHexDelegate(HexMessage, SCA);
       }
     }
 
-    public void Receive(string a, string b, int c, string d, int e, int f, int g)
+    public void Receive(string Sender, string Text, int Timestamp, string SCA, int cat_cnt, int cat_total, int cat_ref)
     {
       if (m_ReceiveDelegate != null)
       {
-        m_ReceiveDelegate(a, b, c, d, e, f, g);
-        return;
+        m_ReceiveDelegate(Sender, Text, Timestamp, SCA, cat_cnt, cat_total, cat_ref);
       }
     }
 
