@@ -7,9 +7,9 @@ namespace WirelessDevStudioDebug {
     /// match the control's registered class ID.
     /// </summary>
     [ComImport]
-    [TypeLibType((short) 2)]
+    [TypeLibType(TypeLibTypeFlags.FCanCreate)]
     [Guid("58134EBB-5DD9-44E7-83CA-EBAE38FE3AC1")]
-    [ClassInterface((short) 0)]
+    [ClassInterface(ClassInterfaceType.None)]
     [ComSourceInterfaces("WirelessDevStudioDebug._ISMSOCXEvents\0\0")]
     public class CSMSOCXClass : ISMSOCX, CSMSOCX, _ISMSOCXEvents_Event {
         /// <summary>
@@ -133,13 +133,12 @@ namespace WirelessDevStudioDebug {
     }
 
     /// <summary>
-    /// TypeLibType 4304 is a set of type library flags carried over from the control's type
-    /// library, and the interface GUID must match the registered interface ID or the cast to
-    /// ISMSOCX will fail.
+    /// The TypeLibType flags are carried over from the control's type library, and the interface
+    /// GUID must match the registered interface ID or the cast to ISMSOCX will fail.
     /// </summary>
     [ComImport]
     [Guid("9B189F31-B47E-4EF2-8C81-D938A6FB67B9")]
-    [TypeLibType((short) 4304)]
+    [TypeLibType(TypeLibTypeFlags.FHidden | TypeLibTypeFlags.FDual | TypeLibTypeFlags.FNonExtensible | TypeLibTypeFlags.FDispatchable)]
     public interface ISMSOCX {
         [DispId(1)]
         [MethodImpl(MethodImplOptions.InternalCall)]
