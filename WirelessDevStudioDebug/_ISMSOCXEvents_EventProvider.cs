@@ -27,7 +27,6 @@ namespace WirelessDevStudioDebug
 		/// </summary>
 		private void  Init()
 		{
-			System.Runtime.InteropServices.UCOMIConnectionPoint tmp;
 			System.Guid tmpguid;
 			byte[] tmpbytes = new byte[16];
 			tmpbytes[0] = 228;
@@ -49,8 +48,7 @@ namespace WirelessDevStudioDebug
 			// The 16 bytes are the interface ID the container is asked for.
 			tmpguid = new System.Guid(tmpbytes);
 			// If the container does not expose this interface, the call fails and no add proceeds.
-			m_ConnectionPointContainer.FindConnectionPoint(ref tmpguid, out tmp);
-			m_ConnectionPoint = (System.Runtime.InteropServices.UCOMIConnectionPoint) tmp;
+			m_ConnectionPointContainer.FindConnectionPoint(ref tmpguid, out m_ConnectionPoint);
 			m_aEventSinkHelpers = new System.Collections.ArrayList();
 		}
 		
@@ -64,16 +62,16 @@ namespace WirelessDevStudioDebug
 				{
 					Init();
 				}
-				_ISMSOCXEvents_SinkHelper tmp = new _ISMSOCXEvents_SinkHelper();
-				int tmpCookie = 0;
+				_ISMSOCXEvents_SinkHelper eventSinkHelper = new _ISMSOCXEvents_SinkHelper();
+				int cookie = 0;
 				// Each handler gets its own sink and Advise call. Adding the same handler twice
 				// yields two sinks and two cookies, and the event reaches it twice. If Advise
 				// throws, the helper is never added to the list.
-				m_ConnectionPoint.Advise(tmp, out tmpCookie);
+				m_ConnectionPoint.Advise(eventSinkHelper, out cookie);
 				// The cookie is the only way to Unadvise this sink later.
-				tmp.m_dwCookie = tmpCookie;
-				tmp.m_AsyncErrorDelegate = handler;
-				m_aEventSinkHelpers.Add(tmp);
+				eventSinkHelper.m_dwCookie = cookie;
+				eventSinkHelper.m_AsyncErrorDelegate = handler;
+				m_aEventSinkHelpers.Add(eventSinkHelper);
 			}
 		}
 		
@@ -86,13 +84,13 @@ namespace WirelessDevStudioDebug
 				int count = m_aEventSinkHelpers == null ? 0 : m_aEventSinkHelpers.Count;
 				for (int index = 0; index < count; index++)
 				{
-					_ISMSOCXEvents_SinkHelper tmp = (_ISMSOCXEvents_SinkHelper) m_aEventSinkHelpers[index];
+					_ISMSOCXEvents_SinkHelper eventSinkHelper = (_ISMSOCXEvents_SinkHelper) m_aEventSinkHelpers[index];
 					// Helpers for other event kinds leave this slot null and are skipped. Only the
 					// first match is removed, so a handler added twice needs two removes.
-					if ((null != tmp.m_AsyncErrorDelegate && tmp.m_AsyncErrorDelegate.Equals(handler)) == true)
+					if (null != eventSinkHelper.m_AsyncErrorDelegate && eventSinkHelper.m_AsyncErrorDelegate.Equals(handler))
 					{
 						m_aEventSinkHelpers.RemoveAt(index);
-						m_ConnectionPoint.Unadvise(tmp.m_dwCookie);
+						m_ConnectionPoint.Unadvise(eventSinkHelper.m_dwCookie);
 						// With no sinks left, the connection point is released and both fields are
 						// reset, so the next add runs Init again.
 						if (count <= 1)
@@ -120,12 +118,12 @@ namespace WirelessDevStudioDebug
 				{
 					Init();
 				}
-				_ISMSOCXEvents_SinkHelper tmp = new _ISMSOCXEvents_SinkHelper();
-				int tmpCookie = 0;
-				m_ConnectionPoint.Advise(tmp, out tmpCookie);
-				tmp.m_dwCookie = tmpCookie;
-				tmp.m_DataArrivalDelegate = handler;
-				m_aEventSinkHelpers.Add(tmp);
+				_ISMSOCXEvents_SinkHelper eventSinkHelper = new _ISMSOCXEvents_SinkHelper();
+				int cookie = 0;
+				m_ConnectionPoint.Advise(eventSinkHelper, out cookie);
+				eventSinkHelper.m_dwCookie = cookie;
+				eventSinkHelper.m_DataArrivalDelegate = handler;
+				m_aEventSinkHelpers.Add(eventSinkHelper);
 			}
 		}
 		
@@ -139,11 +137,11 @@ namespace WirelessDevStudioDebug
 				int count = m_aEventSinkHelpers == null ? 0 : m_aEventSinkHelpers.Count;
 				for (int index = 0; index < count; index++)
 				{
-					_ISMSOCXEvents_SinkHelper tmp = (_ISMSOCXEvents_SinkHelper) m_aEventSinkHelpers[index];
-					if ((null != tmp.m_DataArrivalDelegate && tmp.m_DataArrivalDelegate.Equals(handler)) == true)
+					_ISMSOCXEvents_SinkHelper eventSinkHelper = (_ISMSOCXEvents_SinkHelper) m_aEventSinkHelpers[index];
+					if (null != eventSinkHelper.m_DataArrivalDelegate && eventSinkHelper.m_DataArrivalDelegate.Equals(handler))
 					{
 						m_aEventSinkHelpers.RemoveAt(index);
-						m_ConnectionPoint.Unadvise(tmp.m_dwCookie);
+						m_ConnectionPoint.Unadvise(eventSinkHelper.m_dwCookie);
 						if (count <= 1)
 						{
 							System.Runtime.InteropServices.Marshal.ReleaseComObject(m_ConnectionPoint);
@@ -167,12 +165,12 @@ namespace WirelessDevStudioDebug
 				{
 					Init();
 				}
-				_ISMSOCXEvents_SinkHelper tmp = new _ISMSOCXEvents_SinkHelper();
-				int tmpCookie = 0;
-				m_ConnectionPoint.Advise(tmp, out tmpCookie);
-				tmp.m_dwCookie = tmpCookie;
-				tmp.m_HangedUpDelegate = handler;
-				m_aEventSinkHelpers.Add(tmp);
+				_ISMSOCXEvents_SinkHelper eventSinkHelper = new _ISMSOCXEvents_SinkHelper();
+				int cookie = 0;
+				m_ConnectionPoint.Advise(eventSinkHelper, out cookie);
+				eventSinkHelper.m_dwCookie = cookie;
+				eventSinkHelper.m_HangedUpDelegate = handler;
+				m_aEventSinkHelpers.Add(eventSinkHelper);
 			}
 		}
 		
@@ -186,11 +184,11 @@ namespace WirelessDevStudioDebug
 				int count = m_aEventSinkHelpers == null ? 0 : m_aEventSinkHelpers.Count;
 				for (int index = 0; index < count; index++)
 				{
-					_ISMSOCXEvents_SinkHelper tmp = (_ISMSOCXEvents_SinkHelper) m_aEventSinkHelpers[index];
-					if ((null != tmp.m_HangedUpDelegate && tmp.m_HangedUpDelegate.Equals(handler)) == true)
+					_ISMSOCXEvents_SinkHelper eventSinkHelper = (_ISMSOCXEvents_SinkHelper) m_aEventSinkHelpers[index];
+					if (null != eventSinkHelper.m_HangedUpDelegate && eventSinkHelper.m_HangedUpDelegate.Equals(handler))
 					{
 						m_aEventSinkHelpers.RemoveAt(index);
-						m_ConnectionPoint.Unadvise(tmp.m_dwCookie);
+						m_ConnectionPoint.Unadvise(eventSinkHelper.m_dwCookie);
 						if (count <= 1)
 						{
 							System.Runtime.InteropServices.Marshal.ReleaseComObject(m_ConnectionPoint);
@@ -214,12 +212,12 @@ namespace WirelessDevStudioDebug
 				{
 					Init();
 				}
-				_ISMSOCXEvents_SinkHelper tmp = new _ISMSOCXEvents_SinkHelper();
-				int tmpCookie = 0;
-				m_ConnectionPoint.Advise(tmp, out tmpCookie);
-				tmp.m_dwCookie = tmpCookie;
-				tmp.m_CallDelegate = handler;
-				m_aEventSinkHelpers.Add(tmp);
+				_ISMSOCXEvents_SinkHelper eventSinkHelper = new _ISMSOCXEvents_SinkHelper();
+				int cookie = 0;
+				m_ConnectionPoint.Advise(eventSinkHelper, out cookie);
+				eventSinkHelper.m_dwCookie = cookie;
+				eventSinkHelper.m_CallDelegate = handler;
+				m_aEventSinkHelpers.Add(eventSinkHelper);
 			}
 		}
 		
@@ -233,11 +231,11 @@ namespace WirelessDevStudioDebug
 				int count = m_aEventSinkHelpers == null ? 0 : m_aEventSinkHelpers.Count;
 				for (int index = 0; index < count; index++)
 				{
-					_ISMSOCXEvents_SinkHelper tmp = (_ISMSOCXEvents_SinkHelper) m_aEventSinkHelpers[index];
-					if ((null != tmp.m_CallDelegate && tmp.m_CallDelegate.Equals(handler)) == true)
+					_ISMSOCXEvents_SinkHelper eventSinkHelper = (_ISMSOCXEvents_SinkHelper) m_aEventSinkHelpers[index];
+					if (null != eventSinkHelper.m_CallDelegate && eventSinkHelper.m_CallDelegate.Equals(handler))
 					{
 						m_aEventSinkHelpers.RemoveAt(index);
-						m_ConnectionPoint.Unadvise(tmp.m_dwCookie);
+						m_ConnectionPoint.Unadvise(eventSinkHelper.m_dwCookie);
 						if (count <= 1)
 						{
 							System.Runtime.InteropServices.Marshal.ReleaseComObject(m_ConnectionPoint);
@@ -261,12 +259,12 @@ namespace WirelessDevStudioDebug
 				{
 					Init();
 				}
-				_ISMSOCXEvents_SinkHelper tmp = new _ISMSOCXEvents_SinkHelper();
-				int tmpCookie = 0;
-				m_ConnectionPoint.Advise(tmp, out tmpCookie);
-				tmp.m_dwCookie = tmpCookie;
-				tmp.m_ClipDelegate = handler;
-				m_aEventSinkHelpers.Add(tmp);
+				_ISMSOCXEvents_SinkHelper eventSinkHelper = new _ISMSOCXEvents_SinkHelper();
+				int cookie = 0;
+				m_ConnectionPoint.Advise(eventSinkHelper, out cookie);
+				eventSinkHelper.m_dwCookie = cookie;
+				eventSinkHelper.m_ClipDelegate = handler;
+				m_aEventSinkHelpers.Add(eventSinkHelper);
 			}
 		}
 		
@@ -280,11 +278,11 @@ namespace WirelessDevStudioDebug
 				int count = m_aEventSinkHelpers == null ? 0 : m_aEventSinkHelpers.Count;
 				for (int index = 0; index < count; index++)
 				{
-					_ISMSOCXEvents_SinkHelper tmp = (_ISMSOCXEvents_SinkHelper) m_aEventSinkHelpers[index];
-					if ((null != tmp.m_ClipDelegate && tmp.m_ClipDelegate.Equals(handler)) == true)
+					_ISMSOCXEvents_SinkHelper eventSinkHelper = (_ISMSOCXEvents_SinkHelper) m_aEventSinkHelpers[index];
+					if (null != eventSinkHelper.m_ClipDelegate && eventSinkHelper.m_ClipDelegate.Equals(handler))
 					{
 						m_aEventSinkHelpers.RemoveAt(index);
-						m_ConnectionPoint.Unadvise(tmp.m_dwCookie);
+						m_ConnectionPoint.Unadvise(eventSinkHelper.m_dwCookie);
 						if (count <= 1)
 						{
 							System.Runtime.InteropServices.Marshal.ReleaseComObject(m_ConnectionPoint);
@@ -308,12 +306,12 @@ namespace WirelessDevStudioDebug
 				{
 					Init();
 				}
-				_ISMSOCXEvents_SinkHelper tmp = new _ISMSOCXEvents_SinkHelper();
-				int tmpCookie = 0;
-				m_ConnectionPoint.Advise(tmp, out tmpCookie);
-				tmp.m_dwCookie = tmpCookie;
-				tmp.m_SendErrorDelegate = handler;
-				m_aEventSinkHelpers.Add(tmp);
+				_ISMSOCXEvents_SinkHelper eventSinkHelper = new _ISMSOCXEvents_SinkHelper();
+				int cookie = 0;
+				m_ConnectionPoint.Advise(eventSinkHelper, out cookie);
+				eventSinkHelper.m_dwCookie = cookie;
+				eventSinkHelper.m_SendErrorDelegate = handler;
+				m_aEventSinkHelpers.Add(eventSinkHelper);
 			}
 		}
 		
@@ -327,11 +325,11 @@ namespace WirelessDevStudioDebug
 				int count = m_aEventSinkHelpers == null ? 0 : m_aEventSinkHelpers.Count;
 				for (int index = 0; index < count; index++)
 				{
-					_ISMSOCXEvents_SinkHelper tmp = (_ISMSOCXEvents_SinkHelper) m_aEventSinkHelpers[index];
-					if ((null != tmp.m_SendErrorDelegate && tmp.m_SendErrorDelegate.Equals(handler)) == true)
+					_ISMSOCXEvents_SinkHelper eventSinkHelper = (_ISMSOCXEvents_SinkHelper) m_aEventSinkHelpers[index];
+					if (null != eventSinkHelper.m_SendErrorDelegate && eventSinkHelper.m_SendErrorDelegate.Equals(handler))
 					{
 						m_aEventSinkHelpers.RemoveAt(index);
-						m_ConnectionPoint.Unadvise(tmp.m_dwCookie);
+						m_ConnectionPoint.Unadvise(eventSinkHelper.m_dwCookie);
 						if (count <= 1)
 						{
 							System.Runtime.InteropServices.Marshal.ReleaseComObject(m_ConnectionPoint);
@@ -355,12 +353,12 @@ namespace WirelessDevStudioDebug
 				{
 					Init();
 				}
-				_ISMSOCXEvents_SinkHelper tmp = new _ISMSOCXEvents_SinkHelper();
-				int tmpCookie = 0;
-				m_ConnectionPoint.Advise(tmp, out tmpCookie);
-				tmp.m_dwCookie = tmpCookie;
-				tmp.m_SentDelegate = handler;
-				m_aEventSinkHelpers.Add(tmp);
+				_ISMSOCXEvents_SinkHelper eventSinkHelper = new _ISMSOCXEvents_SinkHelper();
+				int cookie = 0;
+				m_ConnectionPoint.Advise(eventSinkHelper, out cookie);
+				eventSinkHelper.m_dwCookie = cookie;
+				eventSinkHelper.m_SentDelegate = handler;
+				m_aEventSinkHelpers.Add(eventSinkHelper);
 			}
 		}
 		
@@ -374,11 +372,11 @@ namespace WirelessDevStudioDebug
 				int count = m_aEventSinkHelpers == null ? 0 : m_aEventSinkHelpers.Count;
 				for (int index = 0; index < count; index++)
 				{
-					_ISMSOCXEvents_SinkHelper tmp = (_ISMSOCXEvents_SinkHelper) m_aEventSinkHelpers[index];
-					if ((null != tmp.m_SentDelegate && tmp.m_SentDelegate.Equals(handler)) == true)
+					_ISMSOCXEvents_SinkHelper eventSinkHelper = (_ISMSOCXEvents_SinkHelper) m_aEventSinkHelpers[index];
+					if (null != eventSinkHelper.m_SentDelegate && eventSinkHelper.m_SentDelegate.Equals(handler))
 					{
 						m_aEventSinkHelpers.RemoveAt(index);
-						m_ConnectionPoint.Unadvise(tmp.m_dwCookie);
+						m_ConnectionPoint.Unadvise(eventSinkHelper.m_dwCookie);
 						if (count <= 1)
 						{
 							System.Runtime.InteropServices.Marshal.ReleaseComObject(m_ConnectionPoint);
@@ -402,12 +400,12 @@ namespace WirelessDevStudioDebug
 				{
 					Init();
 				}
-				_ISMSOCXEvents_SinkHelper tmp = new _ISMSOCXEvents_SinkHelper();
-				int tmpCookie = 0;
-				m_ConnectionPoint.Advise(tmp, out tmpCookie);
-				tmp.m_dwCookie = tmpCookie;
-				tmp.m_ReportDelegate = handler;
-				m_aEventSinkHelpers.Add(tmp);
+				_ISMSOCXEvents_SinkHelper eventSinkHelper = new _ISMSOCXEvents_SinkHelper();
+				int cookie = 0;
+				m_ConnectionPoint.Advise(eventSinkHelper, out cookie);
+				eventSinkHelper.m_dwCookie = cookie;
+				eventSinkHelper.m_ReportDelegate = handler;
+				m_aEventSinkHelpers.Add(eventSinkHelper);
 			}
 		}
 		
@@ -421,11 +419,11 @@ namespace WirelessDevStudioDebug
 				int count = m_aEventSinkHelpers == null ? 0 : m_aEventSinkHelpers.Count;
 				for (int index = 0; index < count; index++)
 				{
-					_ISMSOCXEvents_SinkHelper tmp = (_ISMSOCXEvents_SinkHelper) m_aEventSinkHelpers[index];
-					if ((null != tmp.m_ReportDelegate && tmp.m_ReportDelegate.Equals(handler)) == true)
+					_ISMSOCXEvents_SinkHelper eventSinkHelper = (_ISMSOCXEvents_SinkHelper) m_aEventSinkHelpers[index];
+					if (null != eventSinkHelper.m_ReportDelegate && eventSinkHelper.m_ReportDelegate.Equals(handler))
 					{
 						m_aEventSinkHelpers.RemoveAt(index);
-						m_ConnectionPoint.Unadvise(tmp.m_dwCookie);
+						m_ConnectionPoint.Unadvise(eventSinkHelper.m_dwCookie);
 						if (count <= 1)
 						{
 							System.Runtime.InteropServices.Marshal.ReleaseComObject(m_ConnectionPoint);
@@ -449,12 +447,12 @@ namespace WirelessDevStudioDebug
 				{
 					Init();
 				}
-				_ISMSOCXEvents_SinkHelper tmp = new _ISMSOCXEvents_SinkHelper();
-				int tmpCookie = 0;
-				m_ConnectionPoint.Advise(tmp, out tmpCookie);
-				tmp.m_dwCookie = tmpCookie;
-				tmp.m_ReceiveHexDelegate = handler;
-				m_aEventSinkHelpers.Add(tmp);
+				_ISMSOCXEvents_SinkHelper eventSinkHelper = new _ISMSOCXEvents_SinkHelper();
+				int cookie = 0;
+				m_ConnectionPoint.Advise(eventSinkHelper, out cookie);
+				eventSinkHelper.m_dwCookie = cookie;
+				eventSinkHelper.m_ReceiveHexDelegate = handler;
+				m_aEventSinkHelpers.Add(eventSinkHelper);
 			}
 		}
 		
@@ -468,11 +466,11 @@ namespace WirelessDevStudioDebug
 				int count = m_aEventSinkHelpers == null ? 0 : m_aEventSinkHelpers.Count;
 				for (int index = 0; index < count; index++)
 				{
-					_ISMSOCXEvents_SinkHelper tmp = (_ISMSOCXEvents_SinkHelper) m_aEventSinkHelpers[index];
-					if ((null != tmp.m_ReceiveHexDelegate && tmp.m_ReceiveHexDelegate.Equals(handler)) == true)
+					_ISMSOCXEvents_SinkHelper eventSinkHelper = (_ISMSOCXEvents_SinkHelper) m_aEventSinkHelpers[index];
+					if (null != eventSinkHelper.m_ReceiveHexDelegate && eventSinkHelper.m_ReceiveHexDelegate.Equals(handler))
 					{
 						m_aEventSinkHelpers.RemoveAt(index);
-						m_ConnectionPoint.Unadvise(tmp.m_dwCookie);
+						m_ConnectionPoint.Unadvise(eventSinkHelper.m_dwCookie);
 						if (count <= 1)
 						{
 							System.Runtime.InteropServices.Marshal.ReleaseComObject(m_ConnectionPoint);
@@ -496,12 +494,12 @@ namespace WirelessDevStudioDebug
 				{
 					Init();
 				}
-				_ISMSOCXEvents_SinkHelper tmp = new _ISMSOCXEvents_SinkHelper();
-				int tmpCookie = 0;
-				m_ConnectionPoint.Advise(tmp, out tmpCookie);
-				tmp.m_dwCookie = tmpCookie;
-				tmp.m_ReceiveDelegate = handler;
-				m_aEventSinkHelpers.Add(tmp);
+				_ISMSOCXEvents_SinkHelper eventSinkHelper = new _ISMSOCXEvents_SinkHelper();
+				int cookie = 0;
+				m_ConnectionPoint.Advise(eventSinkHelper, out cookie);
+				eventSinkHelper.m_dwCookie = cookie;
+				eventSinkHelper.m_ReceiveDelegate = handler;
+				m_aEventSinkHelpers.Add(eventSinkHelper);
 			}
 		}
 		
@@ -515,11 +513,11 @@ namespace WirelessDevStudioDebug
 				int count = m_aEventSinkHelpers == null ? 0 : m_aEventSinkHelpers.Count;
 				for (int index = 0; index < count; index++)
 				{
-					_ISMSOCXEvents_SinkHelper tmp = (_ISMSOCXEvents_SinkHelper) m_aEventSinkHelpers[index];
-					if ((null != tmp.m_ReceiveDelegate && tmp.m_ReceiveDelegate.Equals(handler)) == true)
+					_ISMSOCXEvents_SinkHelper eventSinkHelper = (_ISMSOCXEvents_SinkHelper) m_aEventSinkHelpers[index];
+					if (null != eventSinkHelper.m_ReceiveDelegate && eventSinkHelper.m_ReceiveDelegate.Equals(handler))
 					{
 						m_aEventSinkHelpers.RemoveAt(index);
-						m_ConnectionPoint.Unadvise(tmp.m_dwCookie);
+						m_ConnectionPoint.Unadvise(eventSinkHelper.m_dwCookie);
 						if (count <= 1)
 						{
 							System.Runtime.InteropServices.Marshal.ReleaseComObject(m_ConnectionPoint);

@@ -29,12 +29,10 @@ namespace WirelessDevStudioDemo
 		/// </summary>
 		private void Init()
 		{
-			System.Runtime.InteropServices.UCOMIConnectionPoint objTemp = null;
 			// This interface ID selects which connection point the container returns.
 			Guid siid = new Guid(new byte[] {0xfb, 0x56, 0x15, 0x5c, 
 				0x46, 0x1f, 0x19, 0x48, 0x9d, 0xe5, 0x2a, 0xd3, 0x4e, 0x59, 0xff, 0x53});
-			m_ConnectionPointContainer.FindConnectionPoint(ref siid, out objTemp);
-			m_ConnectionPoint = ((System.Runtime.InteropServices.UCOMIConnectionPoint)(objTemp));
+			m_ConnectionPointContainer.FindConnectionPoint(ref siid, out m_ConnectionPoint);
 			m_aEventSinkHelpers = new System.Collections.ArrayList();
 		}
 
