@@ -2,7 +2,7 @@ Option Explicit On
 Imports System.Runtime.InteropServices
 
 Friend Module HexCoding
-#Region "Constant value deifinitions"
+#Region "Constant value definitions"
 #Region "TPDU type"
     Public Const PDU_NOTDEFINED As Short = &H0
     Public Const PDU_DELIVER As Short = &H1
@@ -379,11 +379,11 @@ Friend Module HexCoding
 
         Select Case pdu.type
             Case PDU_DELIVER
-                dest = dest & ToHex(CType(pdu.deliver.flags, Long))
+                dest = dest & ToHex(pdu.deliver.flags)
                 If Len(pdu.deliver.channel) > 0 Then
                     has_extra_flag = True
                     ' The flags byte, all that is written so far, is marked as well.
-                    dest = ToHex(CType(pdu.deliver.flags Or SMS_TPDU_HAS_EXTRA_FLAGS, Long))
+                    dest = ToHex(pdu.deliver.flags Or SMS_TPDU_HAS_EXTRA_FLAGS)
                     dest = dest & ToHex(SMS_BITS_TP_EXTRA_HAS_CHANNEL)
                     tmp_len = Len(pdu.deliver.channel)
                     ' The channel length must fit in one byte. Longer channels return -1
@@ -407,7 +407,7 @@ Friend Module HexCoding
                     Exit Function
                 End If
                 dest = dest & tmp
-                dest = dest & ToHex(CType(pdu.deliver.proto_id, Long))
+                dest = dest & ToHex(pdu.deliver.proto_id)
                 tmp_short = sms_timestamp_serialize(tmp, pdu.deliver.sc_timestamp)
                 If tmp_short <> 0 Then
                     sms_serialize = tmp_short
@@ -421,12 +421,12 @@ Friend Module HexCoding
                 End If
                 dest = dest & tmp
             Case PDU_DELIVER_REPORT
-                dest = dest & ToHex(CType(pdu.deliver_report.ack, Long))
-                dest = dest & ToHex(CType(pdu.deliver_report.has_pi, Long))
-                dest = dest & ToHex(CType(pdu.deliver_report.flags, Long))
-                dest = dest & ToHex(CType(pdu.deliver_report.cause, Long))
-                dest = dest & ToHex(CType(pdu.deliver_report.parameters, Long))
-                dest = dest & ToHex(CType(pdu.deliver_report.proto_id, Long))
+                dest = dest & ToHex(pdu.deliver_report.ack)
+                dest = dest & ToHex(pdu.deliver_report.has_pi)
+                dest = dest & ToHex(pdu.deliver_report.flags)
+                dest = dest & ToHex(pdu.deliver_report.cause)
+                dest = dest & ToHex(pdu.deliver_report.parameters)
+                dest = dest & ToHex(pdu.deliver_report.proto_id)
                 tmp_short = sms_data_serialize(tmp, pdu.deliver_report.Data)
                 If tmp_short <> 0 Then
                     sms_serialize = tmp_short
@@ -434,20 +434,20 @@ Friend Module HexCoding
                 End If
                 dest = dest & tmp
             Case PDU_SUBMIT
-                dest = dest & ToHex(CType(pdu.submit.flags, Long))
+                dest = dest & ToHex(pdu.submit.flags)
                 If (pdu.submit.QoS > 0) Then
                     has_extra_flag = True
-                    dest = ToHex(CType(pdu.submit.flags Or SMS_TPDU_HAS_EXTRA_FLAGS, Long))
+                    dest = ToHex(pdu.submit.flags Or SMS_TPDU_HAS_EXTRA_FLAGS)
                     dest = dest & ToHex(SMS_BITS_TP_EXTRA_HAS_QOS)
-                    dest = dest & ToHex(CType(pdu.submit.QoS, Long))
+                    dest = dest & ToHex(pdu.submit.QoS)
                 End If
                 ' message_ref is written as four bytes, highest first. Each ToHex call keeps
                 ' only the low byte of the quotient. Because message_ref is a Short, the first
                 ' two bytes are "00" for values 0 to 32767.
-                dest = dest & ToHex(CType(Fix(pdu.submit.message_ref \ &H1000000), Long))
-                dest = dest & ToHex(CType(Fix(pdu.submit.message_ref \ &H10000), Long))
-                dest = dest & ToHex(CType(Fix(pdu.submit.message_ref \ &H100), Long))
-                dest = dest & ToHex(CType(pdu.submit.message_ref, Long))
+                dest = dest & ToHex(pdu.submit.message_ref \ &H1000000)
+                dest = dest & ToHex(pdu.submit.message_ref \ &H10000)
+                dest = dest & ToHex(pdu.submit.message_ref \ &H100)
+                dest = dest & ToHex(pdu.submit.message_ref)
                 tmp_short = sms_addr_serialize(tmp, pdu.submit.sender)
                 If tmp_short <> 0 Then
                     sms_serialize = tmp_short
@@ -467,13 +467,13 @@ Friend Module HexCoding
                 dest_list_size = CType(UBound(pdu.submit.dest_list, 1) + 1, Short)
                 If (dest_list_size > &HFFFF) Then
                     Beep()
-                    MsgBox("Too many addresses in sms_serialize()", 16, "Error " & CType(-1, String))
+                    MsgBox("Too many addresses in sms_serialize()", MsgBoxStyle.Critical, "Error -1")
                     sms_serialize = -1 'E.NO_MEMORY
                     Exit Function
                 End If
                 ' The count is written as two bytes, high byte first, so 3 becomes "0003".
-                dest = dest & ToHex(CType(Fix(dest_list_size \ 256), Long))
-                dest = dest & ToHex(CType(dest_list_size, Long))
+                dest = dest & ToHex(dest_list_size \ 256)
+                dest = dest & ToHex(dest_list_size)
 
                 For i = 0 To dest_list_size - 1
                     tmp_short = sms_addr_serialize(tmp, pdu.submit.dest_list(i))
@@ -483,7 +483,7 @@ Friend Module HexCoding
                     End If
                     dest = dest & tmp
                 Next
-                dest = dest & ToHex(CType(pdu.submit.proto_id, Long))
+                dest = dest & ToHex(pdu.submit.proto_id)
                 tmp_short = sms_vp_serialize(tmp, pdu.submit.validity)
                 If tmp_short <> 0 Then
                     sms_serialize = tmp_short
@@ -497,13 +497,13 @@ Friend Module HexCoding
                 End If
                 dest = dest & tmp
             Case PDU_SUBMIT_REPORT
-                dest = dest & ToHex(CType(pdu.submit_report.ack, Long))
-                dest = dest & ToHex(CType(pdu.submit_report.has_pi, Long))
-                dest = dest & ToHex(CType(pdu.submit_report.has_scts, Long))
-                dest = dest & ToHex(CType(pdu.submit_report.flags, Long))
-                dest = dest & ToHex(CType(pdu.submit_report.cause, Long))
-                dest = dest & ToHex(CType(pdu.submit_report.parameters, Long))
-                dest = dest & ToHex(CType(pdu.submit_report.proto_id, Long))
+                dest = dest & ToHex(pdu.submit_report.ack)
+                dest = dest & ToHex(pdu.submit_report.has_pi)
+                dest = dest & ToHex(pdu.submit_report.has_scts)
+                dest = dest & ToHex(pdu.submit_report.flags)
+                dest = dest & ToHex(pdu.submit_report.cause)
+                dest = dest & ToHex(pdu.submit_report.parameters)
+                dest = dest & ToHex(pdu.submit_report.proto_id)
                 tmp_short = sms_timestamp_serialize(tmp, pdu.submit_report.sc_timestamp)
                 If tmp_short <> 0 Then
                     sms_serialize = tmp_short
@@ -517,8 +517,8 @@ Friend Module HexCoding
                 End If
                 dest = dest & tmp
             Case PDU_STATUS_REPORT
-                dest = dest & ToHex(CType(pdu.status_report.has_pi, Long))
-                dest = dest & ToHex(CType(pdu.status_report.flags Or SMS_TPDU_HAS_EXTRA_FLAGS, Long))
+                dest = dest & ToHex(pdu.status_report.has_pi)
+                dest = dest & ToHex(pdu.status_report.flags Or SMS_TPDU_HAS_EXTRA_FLAGS)
                 ' Status reports always get an extra-flags byte with HAS_REASON set, so they
                 ' are always written with the explicit status byte and the two-byte reason
                 ' further down.
@@ -536,10 +536,10 @@ Friend Module HexCoding
                 Else
                     dest = dest & ToHex(SMS_BITS_TP_EXTRA_HAS_REASON)
                 End If
-                dest = dest & ToHex(CType(Fix(pdu.status_report.message_ref \ &H1000000), Long))
-                dest = dest & ToHex(CType(Fix(pdu.status_report.message_ref \ &H10000), Long))
-                dest = dest & ToHex(CType(Fix(pdu.status_report.message_ref \ &H100), Long))
-                dest = dest & ToHex(CType(pdu.status_report.message_ref, Long))
+                dest = dest & ToHex(pdu.status_report.message_ref \ &H1000000)
+                dest = dest & ToHex(pdu.status_report.message_ref \ &H10000)
+                dest = dest & ToHex(pdu.status_report.message_ref \ &H100)
+                dest = dest & ToHex(pdu.status_report.message_ref)
                 tmp_short = sms_addr_serialize(tmp, pdu.status_report.Recipient)
                 If tmp_short <> 0 Then
                     sms_serialize = tmp_short
@@ -558,11 +558,11 @@ Friend Module HexCoding
                     Exit Function
                 End If
                 dest = dest & tmp
-                dest = dest & ToHex(CType(pdu.status_report.status, Long))
-                dest = dest & ToHex(CType(Fix(pdu.status_report.reason \ &H100), Long))
-                dest = dest & ToHex(CType(pdu.status_report.reason, Long))
-                dest = dest & ToHex(CType(pdu.status_report.parameters, Long))
-                dest = dest & ToHex(CType(pdu.status_report.proto_id, Long))
+                dest = dest & ToHex(pdu.status_report.status)
+                dest = dest & ToHex(pdu.status_report.reason \ &H100)
+                dest = dest & ToHex(pdu.status_report.reason)
+                dest = dest & ToHex(pdu.status_report.parameters)
+                dest = dest & ToHex(pdu.status_report.proto_id)
                 tmp_short = sms_data_serialize(tmp, pdu.status_report.Data)
                 If tmp_short <> 0 Then
                     sms_serialize = tmp_short
@@ -570,17 +570,17 @@ Friend Module HexCoding
                 End If
                 dest = dest & tmp
             Case PDU_COMMAND
-                dest = dest & ToHex(CType(pdu.lCommand.flags, Long))
-                dest = dest & ToHex(CType(Fix(pdu.lCommand.message_ref \ &H1000000), Long))
-                dest = dest & ToHex(CType(Fix(pdu.lCommand.message_ref \ &H10000), Long))
-                dest = dest & ToHex(CType(Fix(pdu.lCommand.message_ref \ &H100), Long))
-                dest = dest & ToHex(CType(pdu.lCommand.message_ref, Long))
-                dest = dest & ToHex(CType(pdu.lCommand.proto_id, Long))
-                dest = dest & ToHex(CType(pdu.lCommand.lCommand, Long))
-                dest = dest & ToHex(CType(Fix(pdu.lCommand.message_no \ &H1000000), Long))
-                dest = dest & ToHex(CType(Fix(pdu.lCommand.message_no \ &H10000), Long))
-                dest = dest & ToHex(CType(Fix(pdu.lCommand.message_no \ &H100), Long))
-                dest = dest & ToHex(CType(pdu.lCommand.message_no, Long))
+                dest = dest & ToHex(pdu.lCommand.flags)
+                dest = dest & ToHex(pdu.lCommand.message_ref \ &H1000000)
+                dest = dest & ToHex(pdu.lCommand.message_ref \ &H10000)
+                dest = dest & ToHex(pdu.lCommand.message_ref \ &H100)
+                dest = dest & ToHex(pdu.lCommand.message_ref)
+                dest = dest & ToHex(pdu.lCommand.proto_id)
+                dest = dest & ToHex(pdu.lCommand.lCommand)
+                dest = dest & ToHex(pdu.lCommand.message_no \ &H1000000)
+                dest = dest & ToHex(pdu.lCommand.message_no \ &H10000)
+                dest = dest & ToHex(pdu.lCommand.message_no \ &H100)
+                dest = dest & ToHex(pdu.lCommand.message_no)
                 tmp_short = sms_addr_serialize(tmp, pdu.lCommand.dest_addr)
                 If tmp_short <> 0 Then
                     sms_serialize = tmp_short
@@ -592,7 +592,7 @@ Friend Module HexCoding
                 tmp_len = Len(pdu.lCommand.Data)
                 If (tmp_len > &HFF) Then
                     Beep()
-                    MsgBox("Malformed 'command' message in sms_serialize()", 16, "Error " & CType(-1, String))
+                    MsgBox("Malformed 'command' message in sms_serialize()", MsgBoxStyle.Critical, "Error -1")
                     sms_serialize = -1 'E.NO_MEMORY
                     Exit Function
                 End If
@@ -600,7 +600,7 @@ Friend Module HexCoding
                 dest = dest & ToHexStr(pdu.lCommand.Data)
             Case Else
                 Beep()
-                MsgBox("Bad parameter in sms_serialize()", 16, "Error " & CType(-1, String))
+                MsgBox("Bad parameter in sms_serialize()", MsgBoxStyle.Critical, "Error -1")
                 sms_serialize = -1 'E.NO_ARG
                 Exit Function
         End Select
@@ -608,9 +608,9 @@ Friend Module HexCoding
         ' extra-flags byte was emitted. For example, PDU_SUBMIT with QoS set gets "83" in
         ' front.
         If has_extra_flag Then
-            dest = ToHex(CType(pdu.type Or SMS_TPDU_HAS_EXTRA_FLAGS, Long)) & dest
+            dest = ToHex(pdu.type Or SMS_TPDU_HAS_EXTRA_FLAGS) & dest
         Else
-            dest = ToHex(CType(pdu.type, Long)) & dest
+            dest = ToHex(pdu.type) & dest
         End If
 
 exit_function:
@@ -619,7 +619,7 @@ exit_function:
 err_exception:
         Beep()
         sms_serialize = Err.Number
-        MsgBox(Err.Description, 16, "Error " & CType(Err.Number, String))
+        MsgBox(Err.Description, MsgBoxStyle.Critical, "Error " & Err.Number)
         Resume exit_function
     End Function
 
@@ -648,7 +648,7 @@ err_exception:
         tmp_size = Len(src)
         If tmp_size = 0 Then
             Beep()
-            MsgBox("Bad 'src' parameter()", 16, "Error " & CType(-1, String))
+            MsgBox("Bad 'src' parameter()", MsgBoxStyle.Critical, "Error -1")
             sms_deserialize = -1 'E.NO_ARG
             Exit Function
         End If
@@ -855,7 +855,7 @@ err_exception:
                     Exit Function
                 End If
                 src = Mid(src, 3)
-                dest_list_size += CType(tmp_short, Short)
+                dest_list_size += tmp_short
                 ' A count of 0 gives ReDim(-1), which is an empty array, and the loop below
                 ' does not run.
                 ReDim dest.submit.dest_list(dest_list_size - 1)
@@ -1032,7 +1032,7 @@ err_exception:
                         Exit Function
                     End If
                     src = Mid(src, 3)
-                    dest_list_size += CType(tmp_short, Short)
+                    dest_list_size += tmp_short
                     dest.status_report.reason = dest_list_size
                 Else
                     tmp_short = UnHex(src)
@@ -1123,7 +1123,7 @@ err_exception:
             Case Else
                 dest.type = 0
                 Beep()
-                MsgBox("Malformed data in sms_deserialize()", 16, "Error " & CType(-1, String))
+                MsgBox("Malformed data in sms_deserialize()", MsgBoxStyle.Critical, "Error -1")
                 sms_deserialize = -1 'E.NO_ARG
                 Exit Function
         End Select
@@ -1132,7 +1132,7 @@ err_exception:
         ' even though dest has already been filled.
         If Len(src) > 0 Then
             Beep()
-            MsgBox("Extra data in sms_deserialize()", 16, "Error " & CType(-1, String))
+            MsgBox("Extra data in sms_deserialize()", MsgBoxStyle.Critical, "Error -1")
             sms_deserialize = -1
             Exit Function
         End If
@@ -1144,7 +1144,7 @@ err_exception:
         ' Err.Number is narrowed to a Short for the return value.
         sms_deserialize = CType(Err.Number, Short)
         Beep()
-        MsgBox(Err.Description, 16, "Error " & CType(Err.Number, String))
+        MsgBox(Err.Description, MsgBoxStyle.Critical, "Error " & Err.Number)
         Resume exit_function
     End Function
 
@@ -1163,13 +1163,13 @@ err_exception:
         i_size = Len(Data.value)
         If (i_size > 20) Then
             Beep()
-            MsgBox("Too many chars in sms_addr_serialize()", 16, _
-                "Error " & CType(-1, String))
+            MsgBox("Too many chars in sms_addr_serialize()", MsgBoxStyle.Critical, _
+                "Error -1")
             Return -1
         End If
 
-        dest = dest & ToHex(CType(Data.ton, Long))
-        dest = dest & ToHex(CType(Data.npi, Long))
+        dest = dest & ToHex(Data.ton)
+        dest = dest & ToHex(Data.npi)
         dest = dest & ToHex(i_size)
         dest = dest & ToHexStr(Data.value)
 
@@ -1190,8 +1190,8 @@ err_exception:
         tmp_size = Len(src)
         If tmp_size < 6 Then
             Beep()
-            MsgBox("Not enough chars in sms_addr_deserialize()", 16, _
-                "Error " & CType(-1, String))
+            MsgBox("Not enough chars in sms_addr_deserialize()", MsgBoxStyle.Critical, _
+                "Error -1")
             sms_addr_deserialize = -1
             Exit Function
         End If
@@ -1224,8 +1224,8 @@ err_exception:
         ' leaves the digits available for value, and half of that is the available bytes.
         If ((tmp_size - 6) / 2) < tmp Then
             Beep()
-            MsgBox("Not enough chars in sms_addr_deserialize()", 16, _
-                "Error " & CType(-1, String))
+            MsgBox("Not enough chars in sms_addr_deserialize()", MsgBoxStyle.Critical, _
+                "Error -1")
             sms_addr_deserialize = -1
             Exit Function
         End If
@@ -1247,12 +1247,12 @@ err_exception:
         ' reserved is written as 1 or 0 here. A CType of True to Long would give -1, written
         ' as "FF".
         If (Data.reserved) Then dest = dest & ToHex(1) Else dest = dest & ToHex(0)
-        dest = dest & ToHex(CType(Data.group, Long))
-        dest = dest & ToHex(CType(Data.alphabet, Long))
-        dest = dest & ToHex(CType(Data.compression, Long))
-        dest = dest & ToHex(CType(Data.dcs_class, Long))
-        dest = dest & ToHex(CType(Data.indication, Long))
-        dest = dest & ToHex(CType(Data.dcs, Long))
+        dest = dest & ToHex(Data.group)
+        dest = dest & ToHex(Data.alphabet)
+        dest = dest & ToHex(Data.compression)
+        dest = dest & ToHex(Data.dcs_class)
+        dest = dest & ToHex(Data.indication)
+        dest = dest & ToHex(Data.dcs)
     End Function
 
     ''' <summary>
@@ -1266,8 +1266,8 @@ err_exception:
 
         If (Len(src) < 14) Then
             Beep()
-            MsgBox("Not enough chars in sms_dcs_deserialize()", 16, _
-                "Error " & CType(-1, String))
+            MsgBox("Not enough chars in sms_dcs_deserialize()", MsgBoxStyle.Critical, _
+                "Error -1")
             sms_dcs_deserialize = -1
             Exit Function
         End If
@@ -1338,13 +1338,13 @@ err_exception:
             ByVal Data As sms_timestamp) As Short
         dest = ""
 
-        dest = dest & ToHex(CType(Data.lDay, Long))
-        dest = dest & ToHex(CType(Data.lMonth, Long))
-        dest = dest & ToHex(CType(Data.lYear, Long))
-        dest = dest & ToHex(CType(Data.lHour, Long))
-        dest = dest & ToHex(CType(Data.lMinute, Long))
-        dest = dest & ToHex(CType(Data.lSecond, Long))
-        dest = dest & ToHex(CType(Data.tz, Long))
+        dest = dest & ToHex(Data.lDay)
+        dest = dest & ToHex(Data.lMonth)
+        dest = dest & ToHex(Data.lYear)
+        dest = dest & ToHex(Data.lHour)
+        dest = dest & ToHex(Data.lMinute)
+        dest = dest & ToHex(Data.lSecond)
+        dest = dest & ToHex(Data.tz)
 
         Return 0
     End Function
@@ -1361,8 +1361,8 @@ err_exception:
 
         If (Len(src) < 14) Then
             Beep()
-            MsgBox("Not enough chars in sms_timestamp_deserialize()", 16, _
-                "Error " & CType(-1, String))
+            MsgBox("Not enough chars in sms_timestamp_deserialize()", MsgBoxStyle.Critical, _
+                "Error -1")
             sms_timestamp_deserialize = -1
             Exit Function
         End If
@@ -1438,8 +1438,8 @@ err_exception:
         temp_size = Len(Data.header)
         If (temp_size > 255) Then
             Beep()
-            MsgBox("Too many chars in header in sms_data_serialize()", 16, _
-                "Error " & CType(-1, String))
+            MsgBox("Too many chars in header in sms_data_serialize()", MsgBoxStyle.Critical, _
+                "Error -1")
             Return -1
         End If
         dest = dest & ToHex(temp_size)
@@ -1458,12 +1458,12 @@ err_exception:
         ' 140, written as "008C". Otherwise it counts characters.
         If Data.dcs.alphabet = SMS_ADCS_UCS2 Then
             temp_size *= 2 'All data must be divisable in 2
-            dest = dest & ToHex(CType(Fix(temp_size \ &H100), Long))
-            dest = dest & ToHex(CType(temp_size, Long))
+            dest = dest & ToHex(temp_size \ &H100)
+            dest = dest & ToHex(temp_size)
             dest = dest & ToHexStrUCS2(Data.Data)
         Else
-            dest = dest & ToHex(CType(Fix(temp_size \ &H100), Long))
-            dest = dest & ToHex(CType(temp_size, Long))
+            dest = dest & ToHex(temp_size \ &H100)
+            dest = dest & ToHex(temp_size)
             dest = dest & ToHexStr(Data.Data)
         End If
 
@@ -1486,8 +1486,8 @@ err_exception:
         temp_size = Len(src)
         If (temp_size < 18) Then
             Beep()
-            MsgBox("Not enough chars in sms_data_deserialize()", 16, _
-                "Error " & CType(-1, String))
+            MsgBox("Not enough chars in sms_data_deserialize()", MsgBoxStyle.Critical, _
+                "Error -1")
             sms_data_deserialize = -1
             Exit Function
         End If
@@ -1505,8 +1505,8 @@ err_exception:
         ' bytes, must cover the header plus 8 more bytes before anything else is read.
         If ((temp_size / 2) < (header_size + 8)) Then
             Beep()
-            MsgBox("Not enough chars for header in sms_data_deserialize()", 16, _
-                "Error " & CType(-1, String))
+            MsgBox("Not enough chars for header in sms_data_deserialize()", MsgBoxStyle.Critical, _
+                "Error -1")
             sms_data_deserialize = -1
             Exit Function
         End If
@@ -1524,8 +1524,8 @@ err_exception:
         temp_size = Len(src)
         If (temp_size < 4) Then
             Beep()
-            MsgBox("Not enough chars for header in sms_data_deserialize()", 16, _
-                "Error " & CType(-1, String))
+            MsgBox("Not enough chars for header in sms_data_deserialize()", MsgBoxStyle.Critical, _
+                "Error -1")
             sms_data_deserialize = -1
             Exit Function
         End If
@@ -1547,14 +1547,14 @@ err_exception:
             Exit Function
         End If
         src = Mid(src, 3)
-        data_size += CType(temp_short, Long)
+        data_size += temp_short
 
         temp_size = Len(src)
         ' data_size is in bytes, two digits each.
         If (temp_size < (data_size * 2)) Then
             Beep()
-            MsgBox("Not enough chars for header in sms_data_deserialize()", 16, _
-                "Error " & CType(-1, String))
+            MsgBox("Not enough chars for header in sms_data_deserialize()", MsgBoxStyle.Critical, _
+                "Error -1")
             sms_data_deserialize = -1
             Exit Function
         End If
@@ -1577,20 +1577,20 @@ err_exception:
             ByVal Data As sms_validity_period) As Short
         dest = ""
 
-        dest = dest & ToHex(CType(Fix(Data.type \ &H100), Long))
-        dest = dest & ToHex(CType(Data.type, Long))
+        dest = dest & ToHex(Data.type \ &H100)
+        dest = dest & ToHex(Data.type)
         ' CType(True, Long) is -1, so True is written as "FF" and False as "00". CBool on read
         ' gives True for any nonzero byte.
         dest = dest & ToHex(CType(Data.single_shot, Long))
 
         Select Case Data.type
             Case SMS_VP_NONE, SMS_VP_RELATIVE
-                dest = dest & ToHex(CType(0, Long))
+                dest = dest & ToHex(0)
                 ' seconds is written as four bytes, highest first, so 3600 gives "00000E10".
-                dest = dest & ToHex(CType(Fix(Data.seconds \ &H1000000), Long))
-                dest = dest & ToHex(CType(Fix(Data.seconds \ &H10000), Long))
-                dest = dest & ToHex(CType(Fix(Data.seconds \ &H100), Long))
-                dest = dest & ToHex(CType(Data.seconds, Long))
+                dest = dest & ToHex(Data.seconds \ &H1000000)
+                dest = dest & ToHex(Data.seconds \ &H10000)
+                dest = dest & ToHex(Data.seconds \ &H100)
+                dest = dest & ToHex(Data.seconds)
             Case SMS_VP_ABSOLUTE, SMS_VP_RELATIVE Or SMS_VP_HHMMSS
                 Dim tmp As String
                 Dim tmp_short As Short
@@ -1602,8 +1602,8 @@ err_exception:
                 dest = dest & tmp
             Case Else
                 Beep()
-                MsgBox("malformed data in sms_vp_deserialize()", 16, _
-                    "Error " & CType(-1, String))
+                MsgBox("malformed data in sms_vp_deserialize()", MsgBoxStyle.Critical, _
+                    "Error -1")
                 Return -1
         End Select
     End Function
@@ -1625,8 +1625,8 @@ err_exception:
         tmp_len = Len(src)
         If tmp_len < 8 Then
             Beep()
-            MsgBox("Not enough chars in sms_vp_deserialize()", 16, _
-                "Error " & CType(-1, String))
+            MsgBox("Not enough chars in sms_vp_deserialize()", MsgBoxStyle.Critical, _
+                "Error -1")
             sms_vp_deserialize = -1
             Exit Function
         End If
@@ -1665,14 +1665,12 @@ err_exception:
         End If
         src = Mid(src, 3)
 
-        Dim tmp As Short
-        tmp = tmp_short
-        Select Case tmp
+        Select Case tmp_short
             Case 0
                 If (Len(src) < 8) Then
                     Beep()
-                    MsgBox("Not enough chars in sms_vp_deserialize()", 16, _
-                        "Error " & CType(-1, String))
+                    MsgBox("Not enough chars in sms_vp_deserialize()", MsgBoxStyle.Critical, _
+                        "Error -1")
                     sms_vp_deserialize = -1
                     Exit Function
                 End If
@@ -1723,13 +1721,13 @@ err_exception:
             tmp = "&H" & Mid(Data, 1, 2)
             If (Not IsNumeric(tmp)) Then
                 Beep()
-                MsgBox("Bad parameter in UnHex()", 16, "Error " & CType(-1, String))
+                MsgBox("Bad parameter in UnHex()", MsgBoxStyle.Critical, "Error -1")
                 Exit Function
             End If
             UnHex = CType(Int(tmp), Short)
         Else
             Beep()
-            MsgBox("Not enough chars in UnHex()", 16, "Error " & CType(-1, String))
+            MsgBox("Not enough chars in UnHex()", MsgBoxStyle.Critical, "Error -1")
             Exit Function
         End If
 
@@ -1738,7 +1736,7 @@ exit_function:
 
 err_exception:
         Beep()
-        MsgBox(Err.Description, 16, "Error " & CType(Err.Number, String))
+        MsgBox(Err.Description, MsgBoxStyle.Critical, "Error " & Err.Number)
         Resume exit_function
     End Function
 
@@ -1757,13 +1755,13 @@ err_exception:
             tmp = "&H" & Mid(Data, 1, 8)
             If (Not IsNumeric(tmp)) Then
                 Beep()
-                MsgBox("Bad parameter in UnHex32()", 16, "Error " & CType(-1, String))
+                MsgBox("Bad parameter in UnHex32()", MsgBoxStyle.Critical, "Error -1")
                 Exit Function
             End If
             UnHex32 = CLng(tmp)
         Else
             Beep()
-            MsgBox("Not enough chars in UnHex32()", 16, "Error " & CType(-1, String))
+            MsgBox("Not enough chars in UnHex32()", MsgBoxStyle.Critical, "Error -1")
             Exit Function
         End If
 
@@ -1772,7 +1770,7 @@ exit_function:
 
 err_exception:
         Beep()
-        MsgBox(Err.Description, 16, "Error " & CType(Err.Number, String))
+        MsgBox(Err.Description, MsgBoxStyle.Critical, "Error " & Err.Number)
         Resume exit_function
     End Function
 
@@ -1785,7 +1783,7 @@ err_exception:
 
         ToHexStr = ""
         For i = 1 To Len(src)
-            ToHexStr = ToHexStr & ToHex(CType(Asc(Mid(src, CType(i, Integer), 1)), Long))
+            ToHexStr = ToHexStr & ToHex(Asc(Mid(src, CType(i, Integer), 1)))
         Next i
     End Function
 
@@ -1801,7 +1799,7 @@ err_exception:
         For i = 1 To Len(src)
             tmp = CType(AscW(Mid(src, CType(i, Integer), 1)), Short)
             ToHexStrUCS2 = ToHexStrUCS2 & ToHex(tmp) & _
-                ToHex(CType(Fix(tmp \ &H100), Long))
+                ToHex(tmp \ &H100)
         Next
     End Function
 
@@ -1822,7 +1820,7 @@ err_exception:
 
         If (Len(src) < (tmp_size * 2)) Then
             Beep()
-            MsgBox("Not enough chars in UnHexStr()", 16, "Error " & CType(-1, String))
+            MsgBox("Not enough chars in UnHexStr()", MsgBoxStyle.Critical, "Error -1")
             Exit Function
         End If
 
@@ -1851,14 +1849,14 @@ err_exception:
 
         If (Len(src) < (tmp_size * 2)) Then
             Beep()
-            MsgBox("Not enough chars in UnHexStrUCS2()", 16, "Error " & CType(-1, String))
+            MsgBox("Not enough chars in UnHexStrUCS2()", MsgBoxStyle.Critical, "Error -1")
             Exit Function
         End If
 
         If ((tmp_size Mod 2) = 1) Then
             Beep()
-            MsgBox("In UnHexStrUCS2(): Bad UCS2 string (odd number of bytes)", 16, _
-                "Error " & CType(-1, String))
+            MsgBox("In UnHexStrUCS2(): Bad UCS2 string (odd number of bytes)", MsgBoxStyle.Critical, _
+                "Error -1")
             Exit Function
         End If
 
@@ -1893,7 +1891,7 @@ err_exception:
 
 err_exception:
         Beep()
-        MsgBox(Err.Description, 16, "Error " & CType(Err.Number, String))
+        MsgBox(Err.Description, MsgBoxStyle.Critical, "Error " & Err.Number)
         Exit Function
     End Function
 
