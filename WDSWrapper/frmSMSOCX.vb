@@ -96,14 +96,14 @@ ErrHandler:
     End Sub
 
     Private Sub SMSOCX_Receive(ByVal eventSender As System.Object, ByVal eventArgs As AxWirelessDevStudioDemo._ISMSOCXEvents_ReceiveEvent) Handles SMSOCX.Receive
-        If chkBinary.CheckState = 0 Then
+        If chkBinary.CheckState = CheckState.Unchecked Then
             lstEvents.Items.Add("Received from " & eventArgs.sSender & ": " & eventArgs.text)
         End If
     End Sub
 
     Private Sub SMSOCX_ReceiveHex(ByVal eventSender As System.Object, ByVal eventArgs As AxWirelessDevStudioDemo._ISMSOCXEvents_ReceiveHexEvent) Handles SMSOCX.ReceiveHex
         Dim l_TPDUHEX As HexCoding.sms_tpdu
-        If chkBinary.CheckState = 1 Then
+        If chkBinary.CheckState = CheckState.Checked Then
             If HexCoding.sms_deserialize(l_TPDUHEX, eventArgs.hexMessage) = 0 Then
                 lstEvents.Items.Add("Received from " & IIf(l_TPDUHEX.deliver.orig_addr.ton = HexCoding.SMS_TON_INTL, "+", "") & _
                     l_TPDUHEX.deliver.orig_addr.value & ": " & l_TPDUHEX.deliver.Data.Data)

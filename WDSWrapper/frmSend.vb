@@ -72,7 +72,7 @@ Friend Class frmSend
 		Dim l_i As Integer
 		Dim l_err As Short
 		Dim l_PhoneNo() As String
-		Dim l_OtherChar As String
+		Dim l_HexMessage As String
 		Dim l_bReqReport As Boolean
 		Dim l_bFlash As Boolean
 		Dim l_bUnicodeMsg As Boolean
@@ -93,13 +93,13 @@ Friend Class frmSend
 
         l_Feat = frmSMSOCX.DefInstance.SMSOCX.SupportedFeatures
 
-        If chkFlash.CheckState = 0 Then
+        If chkFlash.CheckState = CheckState.Unchecked Then
             l_bFlash = False
         Else
             l_bFlash = True
         End If
 
-        If chkReqReport.CheckState = 0 Then
+        If chkReqReport.CheckState = CheckState.Unchecked Then
             l_bReqReport = False
         Else
             l_bReqReport = True
@@ -107,9 +107,9 @@ Friend Class frmSend
 
         ' Unlike cmdSend_Click, this path picks the alphabet from the text itself, so a manual
         ' change to chkUCS2 has no effect on queued messages.
-        l_bUnicodeMsg = HexCoding.IsUCS2((txtText.Text))
+        l_bUnicodeMsg = HexCoding.IsUCS2(txtText.Text)
 
-        If frmSMSOCX.DefInstance.chkBinary.CheckState = 0 Then
+        If frmSMSOCX.DefInstance.chkBinary.CheckState = CheckState.Unchecked Then
             'Insert the message into the message queue using SMS functions
             batchid = frmSMSOCX.DefInstance.SMSOCX.AddMessage(txtText.Text, txtAddress.Text, "", "now", l_bFlash, l_bReqReport, False)
             ' The counter is raised only after AddMessage returns; a failure jumps to abort and
@@ -126,7 +126,7 @@ Friend Class frmSend
             'Insert the message into the message queue using low level TPDU coding
             l_PhoneNo = Split(txtAddress.Text, "/")
 
-            l_TPDUHEX.type = 3
+            l_TPDUHEX.type = PDU_SUBMIT
             l_TPDUHEX.submit.message_ref = 0
             l_TPDUHEX.submit.proto_id = 0
             If Len(txtSender.Text) > 0 Then
@@ -139,12 +139,12 @@ Friend Class frmSend
                         MsgBox("Numeric sender not allowed",  MsgBoxStyle.OKOnly + MsgBoxStyle.Critical,  " ")
                         Exit Sub
                     Else
-                        l_TPDUHEX.submit.sender.npi = 1
+                        l_TPDUHEX.submit.sender.npi = SMS_NPI_ISDN_TEL
                         If Mid(txtSender.Text, 1, 1) = "+" Then
-                            l_TPDUHEX.submit.sender.ton = 16 'international type
+                            l_TPDUHEX.submit.sender.ton = SMS_TON_INTL 'international type
                             l_TPDUHEX.submit.sender.value = Mid(txtSender.Text, 2)
                         Else
-                            l_TPDUHEX.submit.sender.ton = 0 'unknown type
+                            l_TPDUHEX.submit.sender.ton = SMS_TON_UNKNOWN 'unknown type
                             l_TPDUHEX.submit.sender.value = txtSender.Text
                         End If
                     End If
@@ -162,13 +162,13 @@ Friend Class frmSend
                         MsgBox("Alphanumeric sender too long (max 11 chars)",  MsgBoxStyle.OKOnly + MsgBoxStyle.Critical,  " ")
                         Exit Sub
                     End If
-                    l_TPDUHEX.submit.sender.npi = 128
-                    l_TPDUHEX.submit.sender.ton = 80
+                    l_TPDUHEX.submit.sender.npi = SMS_NPI_ALPHANUM
+                    l_TPDUHEX.submit.sender.ton = SMS_TON_ALPHANUM
                     l_TPDUHEX.submit.sender.value = txtSender.Text
                 End If
             Else
-                l_TPDUHEX.submit.sender.ton = 0
-                l_TPDUHEX.submit.sender.npi = 0
+                l_TPDUHEX.submit.sender.ton = SMS_TON_UNKNOWN
+                l_TPDUHEX.submit.sender.npi = SMS_NPI_UNKNOWN
                 l_TPDUHEX.submit.sender.value = ""
             End If
             l_TPDUHEX.submit.deferred.lDay = 0
@@ -186,48 +186,48 @@ Friend Class frmSend
             'destination addresses
             ReDim l_TPDUHEX.submit.dest_list(UBound(l_PhoneNo))
             For l_i = 0 To UBound(l_PhoneNo)
-                l_TPDUHEX.submit.dest_list(l_i).npi = 1
+                l_TPDUHEX.submit.dest_list(l_i).npi = SMS_NPI_ISDN_TEL
                 If Mid(l_PhoneNo(l_i), 1, 1) = "+" Then
-                    l_TPDUHEX.submit.dest_list(l_i).ton = 16 'international type
+                    l_TPDUHEX.submit.dest_list(l_i).ton = SMS_TON_INTL 'international type
                     l_TPDUHEX.submit.dest_list(l_i).value = Mid(l_PhoneNo(l_i), 2)
                 Else
-                    l_TPDUHEX.submit.dest_list(l_i).ton = 0 'unknown type
+                    l_TPDUHEX.submit.dest_list(l_i).ton = SMS_TON_UNKNOWN 'unknown type
                     l_TPDUHEX.submit.dest_list(l_i).value = l_PhoneNo(l_i)
                 End If
             Next l_i
             l_TPDUHEX.submit.Data.dcs.reserved = False
-            l_TPDUHEX.submit.Data.dcs.compression = 0
+            l_TPDUHEX.submit.Data.dcs.compression = SMS_CPDCS_NOTCPR
             l_TPDUHEX.submit.Data.dcs.indication = 0
             l_TPDUHEX.submit.Data.dcs.dcs = 0
             If l_bFlash Then
-                l_TPDUHEX.submit.Data.dcs.group = 4 'message with message class
-                l_TPDUHEX.submit.Data.dcs.dcs_class = 1
+                l_TPDUHEX.submit.Data.dcs.group = SMS_GDCS_DCMC 'message with message class
+                l_TPDUHEX.submit.Data.dcs.dcs_class = SMS_MCDCS_CLASS0
             Else
-                l_TPDUHEX.submit.Data.dcs.group = 0
-                l_TPDUHEX.submit.Data.dcs.dcs_class = 0 'default meaning
+                l_TPDUHEX.submit.Data.dcs.group = SMS_GDCS_GENERAL
+                l_TPDUHEX.submit.Data.dcs.dcs_class = SMS_MCDCS_NOCLASS 'default meaning
             End If
             l_TPDUHEX.submit.Data.header = ""
             If l_bUnicodeMsg Then
-                l_TPDUHEX.submit.Data.dcs.alphabet = 2 'UCS2
+                l_TPDUHEX.submit.Data.dcs.alphabet = SMS_ADCS_UCS2
                 l_TPDUHEX.submit.Data.Data = txtText.Text
             Else
-                l_TPDUHEX.submit.Data.dcs.alphabet = 0 'GSM 7 bit default alphabet
+                l_TPDUHEX.submit.Data.dcs.alphabet = SMS_ADCS_DEFAULT 'GSM 7 bit default alphabet
                 ' Only the 7-bit path converts the text; UCS2 text is passed unchanged.
                 l_TPDUHEX.submit.Data.Data = GSMWinConv.Win2GSM(txtText.Text)
             End If
 
             'Message Validity = 63 weeks
-            l_TPDUHEX.submit.validity.type = 16
+            l_TPDUHEX.submit.validity.type = SMS_VP_RELATIVE
             l_TPDUHEX.submit.validity.single_shot = False
             ' 63 weeks in seconds: 63 × 7 × 86400 = 38102400.
             l_TPDUHEX.submit.validity.seconds = 38102400
 
-            ' The encoded hex is written into l_OtherChar; any nonzero return is treated as
+            ' The encoded hex is written into l_HexMessage; any nonzero return is treated as
             ' failure and nothing is queued.
-            l_err = HexCoding.sms_serialize(l_OtherChar, l_TPDUHEX)
+            l_err = HexCoding.sms_serialize(l_HexMessage, l_TPDUHEX)
             If l_err = 0 Then
                 ' Insert the message into the message queue
-                batchid = frmSMSOCX.DefInstance.SMSOCX.AddMessageHex(l_OtherChar)
+                batchid = frmSMSOCX.DefInstance.SMSOCX.AddMessageHex(l_HexMessage)
                 prDataInQueue = prDataInQueue + 1
                 lblQueued.Text = CStr(prDataInQueue)
                 MsgBox("Message " & batchid & " inserted")
@@ -270,8 +270,8 @@ abort:
 		' Send the queued messages
 		'--------------------------------------------------------------------------------
 		Dim batchid As Long
-		Dim l_Value1 As Long
-		Dim l_Value2 As Long
+		Dim l_MsgCount As Long
+		Dim l_Timestamp As Long
 		
         On Error GoTo abort
         txtResult.Text = ""
@@ -279,7 +279,7 @@ abort:
 		
         System.Windows.Forms.Cursor.Current = Cursors.WaitCursor
 
-        batchid = frmSMSOCX.DefInstance.SMSOCX.FlushQueue(l_Value1, l_Value2)
+        batchid = frmSMSOCX.DefInstance.SMSOCX.FlushQueue(l_MsgCount, l_Timestamp)
 		
 		txtResult.Text = "Message(s) sent successfully. Batch ID: '" & CStr(batchid) & "'"
 		prDataInQueue = 0
@@ -303,8 +303,8 @@ abort:
 		Dim l_id As Long
 		Dim l_no As String
 		Dim l_count As Integer
-        Dim lngValue As Long
-        Dim intValue As Long
+        Dim l_Timestamp As Long
+        Dim l_MsgCount As Long
 
         On Error GoTo abort
 
@@ -351,7 +351,7 @@ abort:
         For i = 1 To l_count
             ' Repeat always sends in text mode with flash and status report off, whatever
             ' chkFlash, chkReqReport or the binary-mode checkbox say.
-            l_id = CStr(frmSMSOCX.DefInstance.SMSOCX.Send(txtText.Text, txtAddress.Text, "", "now", False, False, intValue, lngValue, False))
+            l_id = frmSMSOCX.DefInstance.SMSOCX.Send(txtText.Text, txtAddress.Text, "", "now", False, False, l_MsgCount, l_Timestamp, False)
             txtResult.Text = txtResult.Text & "Message(s) sent successfully. Batch ID: '" & CStr(l_id) & "'" & vbNewLine
             lblRepetitions.Text = CStr(i) & "/" & CStr(l_count)
 
@@ -385,14 +385,14 @@ abort:
 		Dim l_batchid As Long
 		Dim l_PhoneNo() As String
 		Dim l_i As Integer
-		Dim l_OtherChar As String
+		Dim l_HexMessage As String
 		Dim l_err As Short
 		Dim l_TPDUHEX As HexCoding.sms_tpdu
 		Dim l_Feat As Integer
 		Dim l_bReqReport As Boolean
 		Dim l_bFlash As Boolean
-		Dim l_Value1 As Long
-		Dim l_Value2 As Long
+		Dim l_MsgCount As Long
+		Dim l_Timestamp As Long
 		
         On Error GoTo abort
 
@@ -410,26 +410,26 @@ abort:
 
         l_Feat = frmSMSOCX.DefInstance.SMSOCX.SupportedFeatures
 
-        If chkFlash.CheckState = 0 Then
+        If chkFlash.CheckState = CheckState.Unchecked Then
             l_bFlash = False
         Else
             l_bFlash = True
         End If
 
-        If chkReqReport.CheckState = 0 Then
+        If chkReqReport.CheckState = CheckState.Unchecked Then
             l_bReqReport = False
         Else
             l_bReqReport = True
         End If
 
-        If frmSMSOCX.DefInstance.chkBinary.CheckState = 0 Then
-            l_batchid = CStr(frmSMSOCX.DefInstance.SMSOCX.Send(txtText.Text, txtAddress.Text, "", "now", l_bFlash, l_bReqReport, l_Value1, l_Value2, False))
+        If frmSMSOCX.DefInstance.chkBinary.CheckState = CheckState.Unchecked Then
+            l_batchid = frmSMSOCX.DefInstance.SMSOCX.Send(txtText.Text, txtAddress.Text, "", "now", l_bFlash, l_bReqReport, l_MsgCount, l_Timestamp, False)
 
         Else
             'Build the message using low level TPDU coding
             l_PhoneNo = Split(txtAddress.Text, "/")
 
-            l_TPDUHEX.type = 3
+            l_TPDUHEX.type = PDU_SUBMIT
             l_TPDUHEX.submit.message_ref = 0
             l_TPDUHEX.submit.proto_id = 0
             If Len(txtSender.Text) > 0 Then
@@ -440,12 +440,12 @@ abort:
                         MsgBox("Numeric sender not allowed",  MsgBoxStyle.OKOnly + MsgBoxStyle.Critical,  " ")
                         Exit Sub
                     Else
-                        l_TPDUHEX.submit.sender.npi = 1
+                        l_TPDUHEX.submit.sender.npi = SMS_NPI_ISDN_TEL
                         If Mid(txtSender.Text, 1, 1) = "+" Then
-                            l_TPDUHEX.submit.sender.ton = 16 'international type
+                            l_TPDUHEX.submit.sender.ton = SMS_TON_INTL 'international type
                             l_TPDUHEX.submit.sender.value = Mid(txtSender.Text, 2)
                         Else
-                            l_TPDUHEX.submit.sender.ton = 0 'unknown type
+                            l_TPDUHEX.submit.sender.ton = SMS_TON_UNKNOWN 'unknown type
                             l_TPDUHEX.submit.sender.value = txtSender.Text
                         End If
                     End If
@@ -461,13 +461,13 @@ abort:
                         MsgBox("Alphanumeric sender too long (max 11 chars)",  MsgBoxStyle.OKOnly + MsgBoxStyle.Critical,  " ")
                         Exit Sub
                     End If
-                    l_TPDUHEX.submit.sender.npi = 128
-                    l_TPDUHEX.submit.sender.ton = 80
+                    l_TPDUHEX.submit.sender.npi = SMS_NPI_ALPHANUM
+                    l_TPDUHEX.submit.sender.ton = SMS_TON_ALPHANUM
                     l_TPDUHEX.submit.sender.value = txtSender.Text
                 End If
             Else
-                l_TPDUHEX.submit.sender.ton = 0
-                l_TPDUHEX.submit.sender.npi = 0
+                l_TPDUHEX.submit.sender.ton = SMS_TON_UNKNOWN
+                l_TPDUHEX.submit.sender.npi = SMS_NPI_UNKNOWN
                 l_TPDUHEX.submit.sender.value = ""
             End If
             l_TPDUHEX.submit.deferred.lDay = 0
@@ -485,46 +485,46 @@ abort:
             'destination addresses
             ReDim l_TPDUHEX.submit.dest_list(UBound(l_PhoneNo))
             For l_i = 0 To UBound(l_PhoneNo)
-                l_TPDUHEX.submit.dest_list(l_i).npi = 1
+                l_TPDUHEX.submit.dest_list(l_i).npi = SMS_NPI_ISDN_TEL
                 If Mid(l_PhoneNo(l_i), 1, 1) = "+" Then
-                    l_TPDUHEX.submit.dest_list(l_i).ton = 16 'international type
+                    l_TPDUHEX.submit.dest_list(l_i).ton = SMS_TON_INTL 'international type
                     l_TPDUHEX.submit.dest_list(l_i).value = Mid(l_PhoneNo(l_i), 2)
                 Else
-                    l_TPDUHEX.submit.dest_list(l_i).ton = 0 'unknown type
+                    l_TPDUHEX.submit.dest_list(l_i).ton = SMS_TON_UNKNOWN 'unknown type
                     l_TPDUHEX.submit.dest_list(l_i).value = l_PhoneNo(l_i)
                 End If
             Next l_i
             l_TPDUHEX.submit.Data.dcs.reserved = False
-            l_TPDUHEX.submit.Data.dcs.compression = 0
+            l_TPDUHEX.submit.Data.dcs.compression = SMS_CPDCS_NOTCPR
             l_TPDUHEX.submit.Data.dcs.indication = 0
             l_TPDUHEX.submit.Data.dcs.dcs = 0
             If l_bFlash Then
-                l_TPDUHEX.submit.Data.dcs.group = 4 'message with message class
-                l_TPDUHEX.submit.Data.dcs.dcs_class = 1
+                l_TPDUHEX.submit.Data.dcs.group = SMS_GDCS_DCMC 'message with message class
+                l_TPDUHEX.submit.Data.dcs.dcs_class = SMS_MCDCS_CLASS0
             Else
-                l_TPDUHEX.submit.Data.dcs.group = 0
-                l_TPDUHEX.submit.Data.dcs.dcs_class = 0 'default meaning
+                l_TPDUHEX.submit.Data.dcs.group = SMS_GDCS_GENERAL
+                l_TPDUHEX.submit.Data.dcs.dcs_class = SMS_MCDCS_NOCLASS 'default meaning
             End If
             l_TPDUHEX.submit.Data.header = ""
             ' The checkbox is reset on every text change to match IsUCS2, so it only differs from
             ' the text when the user toggles it after typing; that manual choice wins here.
-            If chkUCS2.CheckState = 1 Then
-                l_TPDUHEX.submit.Data.dcs.alphabet = 2 'UCS2
+            If chkUCS2.CheckState = CheckState.Checked Then
+                l_TPDUHEX.submit.Data.dcs.alphabet = SMS_ADCS_UCS2
                 l_TPDUHEX.submit.Data.Data = txtText.Text
             Else
-                l_TPDUHEX.submit.Data.dcs.alphabet = 0 'GSM 7 bit default alphabet
+                l_TPDUHEX.submit.Data.dcs.alphabet = SMS_ADCS_DEFAULT 'GSM 7 bit default alphabet
                 l_TPDUHEX.submit.Data.Data = GSMWinConv.Win2GSM(txtText.Text)
             End If
 
             'Message Validity = 63 weeks
-            l_TPDUHEX.submit.validity.type = 16
+            l_TPDUHEX.submit.validity.type = SMS_VP_RELATIVE
             l_TPDUHEX.submit.validity.single_shot = False
             l_TPDUHEX.submit.validity.seconds = 38102400
 
-            l_err = HexCoding.sms_serialize(l_OtherChar, l_TPDUHEX)
+            l_err = HexCoding.sms_serialize(l_HexMessage, l_TPDUHEX)
             If l_err = 0 Then
                 ' Send the message using low level TPDU coding
-                l_batchid = CStr(frmSMSOCX.DefInstance.SMSOCX.SendHex(l_OtherChar, l_Value1, l_Value2))
+                l_batchid = frmSMSOCX.DefInstance.SMSOCX.SendHex(l_HexMessage, l_MsgCount, l_Timestamp)
             Else
                 Beep()
                 MsgBox("Hex encoding failed",  MsgBoxStyle.OKOnly + MsgBoxStyle.Critical,  " ")
@@ -578,7 +578,7 @@ abort:
         End If
         ' The binary-mode checkbox is read only on load, so changing it later does not show or
         ' hide the sender field here.
-        If (frmSMSOCX.DefInstance.chkBinary.CheckState = 1) And (l_Feat And (FEAT_NUM_SENDER Or FEAT_ALPHA_SENDER)) Then
+        If (frmSMSOCX.DefInstance.chkBinary.CheckState = CheckState.Checked) And (l_Feat And (FEAT_NUM_SENDER Or FEAT_ALPHA_SENDER)) Then
             lblSender.Visible = True
             txtSender.Visible = True
             txtSender.Enabled = True
@@ -601,32 +601,32 @@ abort:
 	End Sub
 
 	Private Sub txtText_TextChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles txtText.TextChanged
-		Dim l_ok As Boolean
+		Dim l_bUnicodeMsg As Boolean
 		Dim l_Len As Integer
 		
-		l_ok = HexCoding.IsUCS2(txtText.Text)
-		l_Len = VB.Len((txtText.Text))
+		l_bUnicodeMsg = HexCoding.IsUCS2(txtText.Text)
+		l_Len = VB.Len(txtText.Text)
 		
-		If l_ok Then
+		If l_bUnicodeMsg Then
 			lblText.Text = "Text (UCS2):"
 			' UCS2 allows 70 characters and the 7-bit alphabet 160: 45 characters leave 25 in UCS2
 			' and 115 otherwise. "##" means the limit is exceeded.
 			If l_Len > 70 Then
 				txtRemaining.Text = "##"
 			Else
-				txtRemaining.Text = CStr(70 - VB.Len((txtText.Text)))
+				txtRemaining.Text = CStr(70 - VB.Len(txtText.Text))
 			End If
 			' Overwrites any manual choice on every keystroke, keeping the checkbox in step with
 			' the text.
-			chkUCS2.CheckState = 1
+			chkUCS2.CheckState = CheckState.Checked
 		Else
 			lblText.Text = "Text (ANSI):"
 			If l_Len > 160 Then
 				txtRemaining.Text = "##"
 			Else
-				txtRemaining.Text = CStr(160 - VB.Len((txtText.Text)))
+				txtRemaining.Text = CStr(160 - VB.Len(txtText.Text))
 			End If
-			chkUCS2.CheckState = 0
+			chkUCS2.CheckState = CheckState.Unchecked
 		End If
 	End Sub
 	
