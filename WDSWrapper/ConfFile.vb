@@ -18,9 +18,7 @@ Module ConfFile
 
         ' The config file is only written when a serial port was chosen in the dialog.
         If Len(ComPort) > 0 Then
-            Dim RetVal As Integer
-            RetVal = CreateModemCfg(Path, ComPort, SimPin, Memory, DeleteMsgAtStartup)
-            CreateCfgFile = RetVal
+            CreateCfgFile = CreateModemCfg(Path, ComPort, SimPin, Memory, DeleteMsgAtStartup)
         End If
     End Function
 

@@ -17,16 +17,13 @@ Module FormManager
     Public Sub AddToDataWin(ByRef Data As String, ByRef Incoming As Boolean)
         On Error Resume Next
 
-        Dim sTemp As String
-
         If Incoming Then
             'limit cb size
             If Len(prDataWinInString) > 31000 Then
                 ' Past 31000 characters, only the last Len(Data)+1001 characters are kept before
                 ' appending; e.g. 31001 characters with 50 new ones keeps 1051, then grows to
                 ' 1101.
-                sTemp = Mid(prDataWinInString, Len(prDataWinInString) - Len(Data) - 1000)
-                prDataWinInString = sTemp
+                prDataWinInString = Mid(prDataWinInString, Len(prDataWinInString) - Len(Data) - 1000)
             End If
 
             prDataWinInString = prDataWinInString & Data
@@ -40,8 +37,7 @@ Module FormManager
         Else
             'limit cb size
             If Len(prDataWinOutString) > 31000 Then
-                sTemp = Mid(prDataWinOutString, Len(prDataWinOutString) - Len(Data) - 1000)
-                prDataWinOutString = sTemp
+                prDataWinOutString = Mid(prDataWinOutString, Len(prDataWinOutString) - Len(Data) - 1000)
             End If
 
             prDataWinOutString = prDataWinOutString & Data
